@@ -1,0 +1,62 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents BtnPrint As System.Windows.Forms.Button
+    Public WithEvents TboxFM As System.Windows.Forms.Label
+    Public WithEvents BtnReset As System.Windows.Forms.Button
+    Public WithEvents lblState As System.Windows.Forms.Label
+    Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents st_LogFile As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents st_CfgFile As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Bar_FileStatus As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents Bar_File As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Bar_File_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Bar_File_Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Bar_File_Print As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Bar_File_Exit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Bar_SCR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Bar_SCR_Reset As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents TboxSD As System.Windows.Forms.TextBox
+    Friend WithEvents ScaleComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents TboxST As System.Windows.Forms.TextBox
+    Friend WithEvents Label_UnderArrow As System.Windows.Forms.Label
+    Public WithEvents GB_ViewArea As System.Windows.Forms.GroupBox
+    Friend WithEvents LblFS As System.Windows.Forms.Label
+    Friend WithEvents LblCont As System.Windows.Forms.Label
+    Friend WithEvents LblLine As System.Windows.Forms.Label
+    Friend WithEvents Labelフルスケール As System.Windows.Forms.Label
+    Friend WithEvents Label制御目標 As System.Windows.Forms.Label
+    Friend WithEvents Labelフルスケール単位 As System.Windows.Forms.Label
+    Friend WithEvents Label制御目標値単位 As System.Windows.Forms.Label
+    Friend WithEvents Labelログ数単位 As System.Windows.Forms.Label
+    Public WithEvents GB_LogSetting As System.Windows.Forms.GroupBox
+    Friend WithEvents Label表示下限 As System.Windows.Forms.Label
+    Friend WithEvents Label表示上限 As System.Windows.Forms.Label
+    Public WithEvents OffsetBox As System.Windows.Forms.TextBox
+    Public WithEvents FullScaleBox As System.Windows.Forms.TextBox
+    Friend WithEvents Label表示下限単位 As System.Windows.Forms.Label
+    Friend WithEvents Label表示上限単位 As System.Windows.Forms.Label
+    Public WithEvents BtnCopy As System.Windows.Forms.Button
+    Friend WithEvents Bar_File_Copy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChkScale As System.Windows.Forms.CheckBox
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Bar_File_Save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Labelログ数 As System.Windows.Forms.Label
+    Friend WithEvents Labelオフセット As System.Windows.Forms.Label
+    Friend WithEvents Label制御幅 As System.Windows.Forms.Label
+    Friend WithEvents Labelログ周期 As System.Windows.Forms.Label
+    Friend WithEvents Labelオフセット単位 As System.Windows.Forms.Label
+    Friend WithEvents LblOffset As System.Windows.Forms.Label
+    Friend WithEvents Label制御幅単位 As System.Windows.Forms.Label
+    Friend WithEvents LblBand As System.Windows.Forms.Label
+    Friend WithEvents Labelログ周期単位 As System.Windows.Forms.Label
+    Friend WithEvents LblLogTime As System.Windows.Forms.Label
+    Friend WithEvents Label上限警報単位 As System.Windows.Forms.Label
+    Friend WithEvents LblAL2 As System.Windows.Forms.Label
+
+End Class
