@@ -8,7 +8,6 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Constant"
-    Private Const xlInsideHorizontal As Integer = 12
 #End Region
 
 #Region "Subroutine"

@@ -49,14 +49,12 @@ Partial Public Class frmMain
     Dim ViewPosY As Long
     Dim MinimumGPoints As Integer
 
-    Dim EndCount As Long
     Dim InsetCount As Long
     ''' <summary>
     ''' Holds 12 entries, indexes 0 to 11. The depth follows the value of xlInsideHorizontal, so
     ''' changing that constant changes the undo depth.
     ''' </summary>
     Dim UndoData(xlInsideHorizontal - 1) As UNDO_DATA
-    Dim SelectEnd As Long
     Dim InnerSelect As Long
     Dim SelectLower As Decimal, SelectUpper As Decimal
     Dim InnSelY As Decimal
@@ -74,7 +72,6 @@ Partial Public Class frmMain
     Dim CharSelMY1 As Long
     Dim CharSelMY2 As Long
 
-    Dim LineCount As Long
     Dim CurPosX As Long
     Dim CurPosY As Long
 
@@ -104,7 +101,6 @@ Partial Public Class frmMain
     Const xlRight = -4152
     Const xlLeft = -4131
 
-    Const xlMaxsize = 65000
     Private WithEvents PrintDocument1 As New System.Drawing.Printing.PrintDocument
     Dim printPreviewDialog1 As New System.Windows.Forms.PrintPreviewDialog
 
