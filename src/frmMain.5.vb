@@ -696,14 +696,14 @@ LogOut:
 
 
 
-        DirectryNameS = LogFileName.Substring(0, LogFileName.LastIndexOf("\"))
+        DirectryNameS = LogFileName.Substring(0, LogFileName.LastIndexOfAny({"\"c, "/"c}))
 
-        FileCommonName = LogFileName.Remove(0, LogFileName.LastIndexOf("\") + 1)
+        FileCommonName = LogFileName.Remove(0, LogFileName.LastIndexOfAny({"\"c, "/"c}) + 1)
         ' The base name is cut at its first dot, so "run.a.DAT" gives "run".
         FileCommonName = FileCommonName.Remove(FileCommonName.IndexOf("."), FileCommonName.Length - FileCommonName.IndexOf("."))
 
         FileCount = 1
-        Jfile = 1
+        Jfile = 0
 
         'データロード時の行数が一定行数を超えている場合のみ 65000行に満たない場合は分割しない
         If LogLineCount > 65000 Then
@@ -722,7 +722,7 @@ LogOut:
             ' A last part under 500 lines is merged into the previous file, so 130,200 lines give
             ' 2 files instead of 3.
             If Jfile < 500 Then
-                SaveLineCount = 64999 + Jfile
+                SaveLineCount = 65000 + Jfile
                 Jfile = 0
                 FileCount -= 1
             Else
@@ -764,7 +764,7 @@ LogOut:
                         ' Numbers 1 to 9 get a leading zero, so names run "run_01.DAT",
                         ' "run_02.DAT" and on.
                         If (i.ToString.Length) = 1 Then FileTenk = "0" & i Else FileTenk = i
-                        FileSaveName = DirectryNameS & "\" & FileCommonName & "_" & FileTenk & FileExt
+                        FileSaveName = Path.Combine(DirectryNameS, FileCommonName & "_" & FileTenk & FileExt)
 
                         Try
 

@@ -489,14 +489,14 @@ Partial Public Class frmMain
 #End Region
 
     ''' <summary>
-    ''' Quotes are removed first. With no backslash, LastIndexOf returns -1 and the whole string is
-    ''' kept. For example, "C:\a\b.log" gives "b.log".
+    ''' Quotes are removed first. With no "\" or "/", LastIndexOfAny returns -1 and the whole string
+    ''' is kept. For example, "C:\a\b.log" and "/a/b.log" give "b.log".
     ''' </summary>
     Public Function FileNameExt(FileFullPath As String) As String
-        'ファイルパスの最後の\から後を抽出
+        'ファイルパスの最後の\か/から後を抽出
         Dim ReturnFileNameStr As String
         FileFullPath = FileFullPath.Replace("""", "")
-        ReturnFileNameStr = FileFullPath.Substring(FileFullPath.LastIndexOf("\") + 1)
+        ReturnFileNameStr = FileFullPath.Substring(FileFullPath.LastIndexOfAny({"\"c, "/"c}) + 1)
         Return ReturnFileNameStr
     End Function
 

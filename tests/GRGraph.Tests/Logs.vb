@@ -1,0 +1,44 @@
+Imports System.Reflection
+
+''' <summary>
+''' Test helper: writes the test logs into a temporary folder, as the instrument writes them,
+''' and reads the form's private state.
+''' </summary>
+Friend Module Logs
+
+    Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "GRGraph.Tests." & Guid.NewGuid().ToString("N"))).FullName
+
+    ''' <summary>
+    ''' Writes count records of 64 bytes, CR LF included, from start at the interval in seconds.
+    ''' The value steps 0.50, 0.60 … 1.40 and over again, EXT is 7.00, and the alarm bits of
+    ''' record i come from bits(i), "1000" (none) by default.
+    ''' </summary>
+    Public Function WriteLog(name As String, start As Date, count As Integer, Optional interval As Integer = 60, Optional bits As Func(Of Integer, String) = Nothing) As String
+        Dim file = Path.Combine(Folder, name)
+        Using w As New StreamWriter(file)
+            For i = 0 To count - 1
+                Dim d = start.AddSeconds(interval * i)
+                Dim record = String.Join(",", d.ToString("yyyy/MM/dd"), d.ToString("HH mm ss"), " ", (0.5 + (i Mod 10) / 10).ToString("0.00"), "12.00", "07.00", "0", "0", "{0}", If(bits Is Nothing, "1000", bits(i)))
+                w.Write(String.Format(record, New String("0"c, 65 - record.Length)) & vbCrLf)
+            Next
+        End Using
+        Return file
+    End Function
+
+    Public Function WriteText(name As String, ParamArray lines As String()) As String
+        Dim file = Path.Combine(Folder, name)
+        IO.File.WriteAllText(file, String.Join(vbCrLf, lines))
+        Return file
+    End Function
+
+    ''' <summary>A private field of the form, such as StartCount or InsetCount.</summary>
+    Public Function Field(form As frmMain, name As String) As Object
+        Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+    End Function
+
+    ''' <summary>Raises a control's event through its own protected On... method.</summary>
+    Public Sub Raise(target As Control, name As String, e As EventArgs)
+        target.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
+End Module
