@@ -601,6 +601,9 @@ Partial Public Class frmMain
 
     Private Sub CmbSC_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleComboBox.SelectionChangeCommitted
         CmbSourceChange = True
+        ' Windows raises SelectedValueChanged after this event and Mono before it, so the pick is
+        ' applied here; a SelectedValueChanged that follows finds the flag cleared.
+        CmbSC_SelectedValueChanged(sender, e)
     End Sub
 
     Private Sub CmbSC_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleComboBox.SelectedValueChanged
@@ -610,7 +613,8 @@ Partial Public Class frmMain
 
         Try
             '替幅が変化していない場合には処理はスキップ
-            If CmbSourceChange = False Then Exit Sub
+            ' Only the list's own events are filtered; the date and time boxes call this directly.
+            If sender Is ScaleComboBox And CmbSourceChange = False Then Exit Sub
             CmbSourceChange = False
 
             '文字列であっても日時型に変換できる場合には処理を進める

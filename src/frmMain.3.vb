@@ -266,10 +266,10 @@ Partial Public Class frmMain
         Try
             tmp = FSFormat(sender.Text)
             sTmp = CDec(tmp)
-            ' Branches match the control's Name property, TboxVT for the upper limit and TboxVB
-            ' for the lower one. Any other name updates nothing but still redraws.
+            ' Branches match the control's Name property, FullScaleBox for the upper limit and
+            ' OffsetBox for the lower one. Any other name updates nothing but still redraws.
             Select Case sender.Name
-                Case "TboxVT"
+                Case "FullScaleBox"
                     'フルスケール更新
                     If SetFullScale <> sTmp Then
                         If sTmp = 0 Then sender.Text = SetFullScale
@@ -278,7 +278,7 @@ Partial Public Class frmMain
                         ' it.
                         ChkScale.Checked = True
                     End If
-                Case "TboxVB"
+                Case "OffsetBox"
                     'オフセット更新
                     If SetOffset <> sTmp Then
                         SetOffset = tmp
@@ -291,9 +291,9 @@ Partial Public Class frmMain
             DrawSelectArea()
         Catch ex As Exception
             Select Case sender.Name
-                Case "TboxVT"
+                Case "FullScaleBox"
                     MsgBox("表示上限値を入力して下さい。", MsgBoxStyle.SystemModal, "入力値異常")
-                Case "TboxVB"
+                Case "OffsetBox"
                     MsgBox("表示下限値を入力して下さい。", MsgBoxStyle.SystemModal, "入力値異常")
             End Select
         End Try

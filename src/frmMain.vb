@@ -162,6 +162,8 @@ Partial Public Class frmMain
         DefCLRect.Bottom = Me.Height
         ' MinimumGPoints starts at 1.
         MinimumGPoints = 1
+        ' Prints and previews that have not been through the printer dialog use A4.
+        SelPageSize = Printing.PaperKind.A4
         ' This centres TboxFM over Picture1. For example, Left 10, width 600 and a label width 200
         ' give 10 + 300 - 100 = 210. The Double result is converted back to Integer because Option
         ' Strict is Off.

@@ -41,4 +41,27 @@ Friend Module Logs
         target.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
+    ''' <summary>The top row of the plot area that holds a pixel of the colour, or -1.</summary>
+    Public Function TopRow(form As frmMain, colour As Color) As Integer
+        Dim img = DirectCast(form.Picture1.Image, Bitmap)
+        For y = 0 To img.Height - 1
+            For x = 50 To img.Width - 60
+                If img.GetPixel(x, y).ToArgb() = colour.ToArgb() Then Return y
+            Next
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>An answer that does act with the dialog's controls, then presses its button named press.</summary>
+    Public Function Fill(act As Action(Of Control()), press As String) As Action(Of Form)
+        Return Sub(f)
+                   act(All(f).ToArray())
+                   All(f).OfType(Of Button).First(Function(b) b.Text = press).PerformClick()
+               End Sub
+    End Function
+
+    Private Function All(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(All(k)))
+    End Function
+
 End Module

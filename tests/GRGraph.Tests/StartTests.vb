@@ -5,9 +5,9 @@ Public Class StartTests
     ''' <summary>Starts this test program as the application with the given command line.</summary>
     Private Shared Function Start(ParamArray files As String()) As String
         Dim info As New ProcessStartInfo("mono", String.Join(" ", {New Uri(GetType(Child).Assembly.CodeBase).LocalPath}.Concat(files).Select(Function(a) """" & a & """"))) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+            .UseShellExecute = False, .RedirectStandardOutput = True}
         Using child = Process.Start(info)
-            Dim output = child.StandardOutput.ReadToEnd() & child.StandardError.ReadToEnd()
+            Dim output = child.StandardOutput.ReadToEnd()
             Assert.True(child.WaitForExit(60000))
             Return output.Trim()
         End Using
@@ -16,6 +16,13 @@ Public Class StartTests
     <Fact>
     Public Sub StartShowsTheMainWindowWithTheDropPromptAndFileCommandsGreyed()
         Assert.Equal("True|False|0|", Start())
+    End Sub
+
+    <Fact>
+    Public Sub LogsOnTheCommandLineAreOpenedAndJoined()
+        Dim first = WriteLog("cmd1.DAT", #2026-08-01 09:00#, 60)
+        Dim second = WriteLog("cmd2.DAT", #2026-08-01 10:29#, 60)
+        Assert.Equal("False|True|149|, cmd1.DAT, cmd2.DAT", Start(first, second))
     End Sub
 
 End Class
