@@ -41,6 +41,13 @@ Friend Module Logs
         target.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
+    ''' <summary>Drags the mouse on the graph from one point to another, as a user draws a box.</summary>
+    Public Sub Drag(form As frmMain, x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
+        Raise(form.Picture1, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, x1, y1, 0))
+        Raise(form.Picture1, "MouseMove", New MouseEventArgs(MouseButtons.Left, 0, x2, y2, 0))
+        Raise(form.Picture1, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, x2, y2, 0))
+    End Sub
+
     ''' <summary>The top row of the plot area that holds a pixel of the colour, or -1.</summary>
     Public Function TopRow(form As frmMain, colour As Color) As Integer
         Dim img = DirectCast(form.Picture1.Image, Bitmap)
