@@ -6,7 +6,13 @@ Imports System.Reflection
 ''' </summary>
 Friend Module Logs
 
-    Public ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "GRGraph.Tests." & Guid.NewGuid().ToString("N"))).FullName
+    ''' <summary>The test data's folder, emptied at the start of each run.</summary>
+    Public ReadOnly Folder As String = Fresh(Path.Combine(Path.GetTempPath(), "GRGraph.Tests"))
+
+    Private Function Fresh(folder As String) As String
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Return Directory.CreateDirectory(folder).FullName
+    End Function
 
     ''' <summary>
     ''' Writes count records of 64 bytes, CR LF included, from start at the interval in seconds.
@@ -34,6 +40,11 @@ Friend Module Logs
     ''' <summary>A private field of the form, such as StartCount or InsetCount.</summary>
     Public Function Field(form As frmMain, name As String) As Object
         Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+    End Function
+
+    ''' <summary>The window shown: StartCount and EndCount.</summary>
+    Public Function Window(form As frmMain) As Long()
+        Return {CLng(Field(form, "StartCount")), CLng(Field(form, "EndCount"))}
     End Function
 
     ''' <summary>Raises a control's event through its own protected On... method.</summary>

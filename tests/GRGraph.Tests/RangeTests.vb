@@ -1,9 +1,5 @@
 Public Class RangeTests
 
-    Private Shared Function Window(form As frmMain) As Long()
-        Return {CLng(Field(form, "StartCount")), CLng(Field(form, "EndCount"))}
-    End Function
-
     ''' <summary>Picks a span in the 表示幅 list, with the events in Mono's order.</summary>
     Private Shared Sub Pick(form As frmMain, span As String)
         form.ScaleComboBox.SelectedItem = span

@@ -8,10 +8,6 @@ Public Class ViewTests
         Drag(form, zeroX + width \ 4, CInt(Field(form, "MaxY")) + 20, zeroX + width \ 2, CInt(Field(form, "ZeroY")) - 20)
     End Sub
 
-    Private Shared Function Window(form As frmMain) As Long()
-        Return {CLng(Field(form, "StartCount")), CLng(Field(form, "EndCount"))}
-    End Function
-
     <Fact>
     Public Sub DraggingABoxZoomsToItsRangeAndWithTheValueRangeTickedToItsValues()
         Dim log = WriteLog("zoom.DAT", #2026-08-01 09:00#, 120)
