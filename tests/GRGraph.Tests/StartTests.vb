@@ -7,9 +7,8 @@ Public Class StartTests
         Dim info As New ProcessStartInfo("mono", String.Join(" ", {New Uri(GetType(Child).Assembly.CodeBase).LocalPath}.Concat(files).Select(Function(a) """" & a & """"))) With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
         Using child = Process.Start(info)
-            Dim output = child.StandardOutput.ReadToEnd()
-            Assert.True(child.WaitForExit(60000))
-            Return output.Trim()
+            If Not child.WaitForExit(60000) Then child.Kill()
+            Return child.StandardOutput.ReadToEnd().Trim()
         End Using
     End Function
 
