@@ -52,6 +52,13 @@ Friend Module Logs
         target.GetType().GetMethod("On" & name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
+    ''' <summary>Types text into a box and presses Enter.</summary>
+    Public Sub Enter(form As frmMain, box As TextBox, text As String)
+        form.ActiveControl = box
+        box.Text = text
+        Raise(box, "KeyPress", New KeyPressEventArgs(vbCr))
+    End Sub
+
     ''' <summary>Drags the mouse on the graph from one point to another, as a user draws a box.</summary>
     Public Sub Drag(form As frmMain, x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
         Raise(form.Picture1, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, x1, y1, 0))

@@ -6,13 +6,6 @@ Public Class RangeTests
         Raise(form.ScaleComboBox, "SelectionChangeCommitted", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Types text into a box and presses Enter.</summary>
-    Private Shared Sub Enter(form As frmMain, box As TextBox, text As String)
-        form.ActiveControl = box
-        box.Text = text
-        Raise(box, "KeyPress", New KeyPressEventArgs(vbCr))
-    End Sub
-
     <Fact>
     Public Sub APickedSpanShowsFromTheStartRecordAndDatesOutsideTheLogAreRefused()
         Dim log = WriteLog("span.DAT", #2026-08-01 09:00#, 120)

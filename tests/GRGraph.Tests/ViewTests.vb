@@ -88,10 +88,8 @@ Public Class ViewTests
         Gui.Run(
             Sub(form)
                 form.FileOpen(log)
-                form.ActiveControl = form.FullScaleBox
                 For i = 1 To 13
-                    form.FullScaleBox.Text = (1.4 + i / 20).ToString("0.00")
-                    Raise(form.FullScaleBox, "KeyPress", New KeyPressEventArgs(vbCr))
+                    Enter(form, form.FullScaleBox, (1.4 + i / 20).ToString("0.00"))
                 Next
                 Assert.Equal(11, CInt(Field(form, "UndoIndex")))
                 For i = 1 To 10
