@@ -768,7 +768,7 @@ LogOut:
 
                         Try
 
-                            rtStreamWriteCSV = New StreamWriter(FileSaveName)
+                            rtStreamWriteCSV = New StreamWriter(FileSaveName) With {.NewLine = vbCrLf}
 
                             Do Until ReadCount > Jfile
                                 ReadLine = rtStreamReadDAT.ReadLine

@@ -17,6 +17,12 @@ Public Class SaveTests
         Assert.Equal(File.ReadAllLines(log), parts.SelectMany(AddressOf File.ReadAllLines))
         Assert.Equal(Path.Combine(Logs.Folder, "big" & records & "_01.DAT"), parts(0))
         Assert.Equal(records * 64L, New FileInfo(log).Length)
+        Assert.All(parts, Sub(part) Assert.Equal(File.ReadAllLines(part).Length * 64L, New FileInfo(part).Length))
+        Gui.Run(
+            Sub(form)
+                form.FileOpen(parts.Last())
+                Assert.Equal(CLng(File.ReadAllLines(parts.Last()).Length), form.LogLineCount)
+            End Sub)
     End Sub
 
     <Fact>
