@@ -6,10 +6,16 @@ Public Class FileTests
 
     <Fact>
     Public Sub OpenMenuReadsOneLogAndDrawsIt()
-        Dim log = WriteLog("one.DAT", #2026-08-01 09:00#, 120)
+        WriteLog("one.DAT", #2026-08-01 09:00#, 120)
+        ' Types into the dialog's file name box and presses Open, as a user does.
+        Dim type = Function(text As String) Fill(Sub(c) c.OfType(Of ComboBox).First(Function(name) name.DropDownStyle = ComboBoxStyle.DropDown).Text = text, "Open")
         Gui.Run(
             Sub(form)
-                Gui.Answers.Enqueue(Fill(Sub(c) c.OfType(Of ComboBox).First(Function(name) name.DropDownStyle = ComboBoxStyle.DropDown).Text = log, "Open"))
+                ' The folder Mono's dialog last showed may be gone: move it into the logs' folder first.
+                Gui.Answers.Enqueue(Sub(f)
+                                        type(Logs.Folder)(f)
+                                        type("one.DAT")(f)
+                                    End Sub)
                 form.Bar_File_Open.PerformClick()
                 Assert.Equal(120L, form.LogLineCount)
                 Assert.Equal("one.DAT", form.st_LogFile.Text)
