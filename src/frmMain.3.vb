@@ -559,7 +559,7 @@ Partial Public Class frmMain
             End If
 
             If UndoIndex > 0 Then BtnUndo.Enabled = True Else BtnUndo.Enabled = False
-            If UndoIndex < 10 Then
+            If UndoIndex < 11 Then
                 ' Redo is offered only if the slot after the current one has been filled.
                 If UndoData(UndoIndex + 1).SUM Then BtnPrev.Enabled = True Else BtnPrev.Enabled = False
             Else

@@ -482,7 +482,9 @@ Partial Public Class frmMain
         ALBrush.Dispose()
         ContBrush.Dispose()
 
-        gx.Dispose()
+        GraphGraphics.Dispose()
+        tBitmap.Dispose()
+        font.Dispose()
         PD.Dispose()
     End Sub
 
