@@ -122,9 +122,10 @@ Partial Public Class frmMain
             Bar_SCR_Reset.Enabled = True
             Bar_Color.Enabled = True
 
-            If String.IsNullOrWhiteSpace(CStr(EdtData.eFLLo)) Then EdtData.eFLLo = 2
+            ' A log without EXT readings leaves the range blank, as 0 to 0: it takes 2 to 12.
+            If EdtData.eFLUp = 0 Then EdtData.eFLLo = 2
 
-            If String.IsNullOrWhiteSpace(CStr(EdtData.eFLUp)) Then EdtData.eFLUp = xlInsideHorizontal
+            If EdtData.eFLUp = 0 Then EdtData.eFLUp = xlInsideHorizontal
 
             ControlEnableCheck()
             ' Every undo slot records LogLineCount, SetOffset and SetFullScale as they stand at
@@ -516,7 +517,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub BtnPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPrev.Click
-        If (UndoIndex > 0) < 9 Then
+        If UndoIndex < 11 Then
             UndoChange(1)
         End If
     End Sub

@@ -272,11 +272,15 @@ Partial Public Class frmMain
                 Case "FullScaleBox"
                     'フルスケール更新
                     If SetFullScale <> sTmp Then
-                        If sTmp = 0 Then sender.Text = SetFullScale
-                        SetFullScale = tmp
-                        ' ChkScale marks that the limits were set by hand, and ViewReset clears
-                        ' it.
-                        ChkScale.Checked = True
+                        ' A zero upper limit is refused and the box gets the current one back.
+                        If sTmp = 0 Then
+                            tmp = SetFullScale
+                        Else
+                            SetFullScale = tmp
+                            ' ChkScale marks that the limits were set by hand, and ViewReset
+                            ' clears it.
+                            ChkScale.Checked = True
+                        End If
                     End If
                 Case "OffsetBox"
                     'オフセット更新
@@ -418,13 +422,14 @@ Partial Public Class frmMain
         Erase GFLPoints
         Erase ErrPoints
 
-        ' Blank band limits fall back to 2 and 12 for scaling the second reading.
-        If String.IsNullOrWhiteSpace(EdtData.eFLLo) Then
+        ' Blank band limits (an upper limit of 0) fall back to 2 and 12 for scaling the second
+        ' reading.
+        If EdtData.eFLUp = 0 Then
             LoValue = 2
         Else
             LoValue = EdtData.eFLLo
         End If
-        If String.IsNullOrWhiteSpace(EdtData.eFLUp) Then
+        If EdtData.eFLUp = 0 Then
             UpValue = 12
         Else
             UpValue = EdtData.eFLUp
@@ -445,13 +450,13 @@ Partial Public Class frmMain
             GShare = New Rectangle(gyValue - 1, gwValue - 1, 3, 3)
             GFLShare = New Rectangle(gyValue - 1, gyUpValue - 1, 3, 3)
             If ALCheck Then
-                ' Convert.ToString in base 2 has no leading zeros, so Substring counts from the
-                ' highest set bit. Character 2 marks AL1 and character 1 marks AL2, and AL1 wins
-                ' when both are set.
-                If Convert.ToString(LogData(StartCount).LogDout, 2).Substring(2, 1) = "1" Then
+                ' Convert.ToString in base 2 has no leading zeros, so the text is widened to the
+                ' record's four digits. Character 2 marks AL1 and character 1 marks AL2, and AL1
+                ' wins when both are set.
+                If Convert.ToString(LogData(StartCount).LogDout, 2).PadLeft(4, "0"c).Substring(2, 1) = "1" Then
                     ErrPoints(0).AL1 = gyValue
                     ALFlg = False
-                ElseIf Convert.ToString(LogData(StartCount).LogDout, 2).Substring(1, 1) = "1" Then
+                ElseIf Convert.ToString(LogData(StartCount).LogDout, 2).PadLeft(4, "0"c).Substring(1, 1) = "1" Then
                     ErrPoints(0).AL2 = gyValue
                     ALFlg = False
                 End If
@@ -466,12 +471,12 @@ Partial Public Class frmMain
                 ' SetOffset). With ZeroY 300, PlotHeight 268 and limits 0 to 100, a value of 50
                 ' gives y 166. The two limits must differ.
                 gwValue = CInt(ZeroY - PlotHeight / (SetFullScale - SetOffset) * (LogData(lngV + StartCount).LogMes - SetOffset))
-                ' The second reading is clamped to eFLLo..eFLUp so its trace stays inside the
+                ' The second reading is clamped to LoValue..UpValue so its trace stays inside the
                 ' plot.
-                If LogData(lngV + StartCount).LogWat > EdtData.eFLUp Then
-                    TmpDec = EdtData.eFLUp
-                ElseIf LogData(lngV + StartCount).LogWat < EdtData.eFLLo Then
-                    TmpDec = EdtData.eFLLo
+                If LogData(lngV + StartCount).LogWat > UpValue Then
+                    TmpDec = UpValue
+                ElseIf LogData(lngV + StartCount).LogWat < LoValue Then
+                    TmpDec = LoValue
                 Else
                     TmpDec = LogData(lngV + StartCount).LogWat
                 End If
@@ -479,10 +484,10 @@ Partial Public Class frmMain
                 GPoints(lngV) = New Point(gyValue, gwValue)
                 GFLPoints(lngV) = New Point(gyValue, gyUpValue)
                 If ALCheck Then
-                    If Convert.ToString(LogData(lngV + StartCount).LogDout, 2).Substring(2, 1) = "1" Then
+                    If Convert.ToString(LogData(lngV + StartCount).LogDout, 2).PadLeft(4, "0"c).Substring(2, 1) = "1" Then
                         ErrPoints(lngV).AL1 = gyValue
                         ALFlg = False
-                    ElseIf Convert.ToString(LogData(lngV + StartCount).LogDout, 2).Substring(1, 1) = "1" Then
+                    ElseIf Convert.ToString(LogData(lngV + StartCount).LogDout, 2).PadLeft(4, "0"c).Substring(1, 1) = "1" Then
                         ErrPoints(lngV).AL2 = gyValue
                         ALFlg = False
                     End If

@@ -420,8 +420,8 @@ Partial Public Class frmMain
             ' zoom.
             If (CurPosX = e.X - 1) Or (CurPosX = e.X) Or (CurPosX = e.X + 1) Then
                 ViewPosX = e.X
-                ' Clicks left or right of the plot are clamped to the edge and read the first
-                ' or last record.
+                ' Clicks left of the plot, or on or right of its right edge, are clamped to the
+                ' edge and read the first or last record; EndCount is exclusive.
                 If ViewPosX < ZeroX Then
                     ViewPosX = ZeroX
                     Reader = "測定日時:" & LogData(CInt(StartCount)).LogDate & _
@@ -431,12 +431,12 @@ Partial Public Class frmMain
                     Else
                         lblState.Text = Reader
                     End If
-                ElseIf ViewPosX > MaxX Then
+                ElseIf ViewPosX >= MaxX Then
                     ViewPosX = MaxX
-                    Reader = "測定日時:" & LogData(CInt(EndCount)).LogDate & _
-                             "    測定値:" & LogData(CInt(EndCount)).LogMes & "mg/L"
+                    Reader = "測定日時:" & LogData(CInt(EndCount - 1)).LogDate & _
+                             "    測定値:" & LogData(CInt(EndCount - 1)).LogMes & "mg/L"
                     If EXTEnable = True Then
-                        lblState.Text = Reader & "   EXT:" & LogData(CInt(EndCount)).LogWat
+                        lblState.Text = Reader & "   EXT:" & LogData(CInt(EndCount - 1)).LogWat
                     Else
                         lblState.Text = Reader
                     End If

@@ -79,10 +79,9 @@ Private Const xlMaxsize As Int32 = 65000&
 
             'ファイルサイズから読込総行数を確定
             If MultiDAT = False Then
-                ' The single-file line count is estimated from the file size at 64 bytes per
-                ' record. For example, a 640,000-byte file gives 10,000 slots, and every line read
-                ' must fit in that many slots.
-                RLe = CULng(FileLen(LogFileName) / 64)
+                ' The single-file line count is counted from the file, so every line read fits
+                ' in the slots whatever the length of its records.
+                RLe = CULng(FileLineCount(LogFileName))
             Else
                 ' For joined files, LogLineCount comes from MultiLogCheck and already includes the
                 ' gap rows between files.
@@ -498,9 +497,8 @@ Private Const xlMaxsize As Int32 = 65000&
 
                 End With
             Loop
-            ' LineCount is the size the record array was allocated with, not a count taken from
-            ' the settings file.
-            EdtData.eLine = CInt(LineCount)
+            ' The line count is that of the loaded log, not a count taken from the settings file.
+            EdtData.eLine = CInt(LogLineCount)
             LblLine.Text = EdtData.eLine
             '-------------------------------------------------------------------
             'フレームデータの振り分け処理
@@ -641,7 +639,9 @@ Private Const xlMaxsize As Int32 = 65000&
             SetLogTime = ri2
 
         Catch ex As Exception
-
+            ' A file that cannot be read or holds no date refuses the join with the error's text.
+            MsgBox(ex.Message & "により結合できません。", , "複数ファイル結合エラー")
+            ri = -1
         End Try
 
 ' Failures jump here past the totals, so LogLineCount and SetLogTime keep their earlier values.

@@ -240,7 +240,7 @@ Partial Public Class frmMain
                 ' column keeps two labels from overlapping.
                 If LineCnt = 0 Or LineCnt Mod 5 = 0 And Not LineCnt = FColNum - 1 Or LineCnt = FColNum Then
                     If LineCnt = FColNum Then
-                        GetFLTotal = EndCount
+                        GetFLTotal = EndCount - 1
                     Else
                         ' Up to 30 samples there is one column per sample, so the ratio is 1 and
                         ' this resolves to StartCount + LineCnt.
@@ -513,9 +513,9 @@ Partial Public Class frmMain
         End If
 
 
-        ' Zeros are added until the text is AddColum + 2 characters long. For example, 5 with
-        ' AddColum 2 gives "5.00".
-        Do Until (ReturnStr.Length - 2) = AddColum
+        ' Zeros are added until AddColum digits follow the point. For example, 5 with AddColum 2
+        ' gives "5.00" and 123 with AddColum 1 gives "123.0".
+        Do Until (ReturnStr.Length - InStr(ReturnStr, ".")) >= AddColum
             ReturnStr = ReturnStr & "0"
         Loop
 

@@ -78,9 +78,9 @@ Partial Public Class frmMain
                 tmpTime.strDate = DateValue(CStr(varDate))
                 tmpTime.strTime = TimeValue(CStr(varDate))
             Case 1
-                tmpTime.strDate = DateValue(CStr(varDate))
                 ' Exactly 30 seconds rounds down; only 31 and above move to the next minute.
                 If varDate.Second > 30 Then varDate = varDate.AddMinutes(1)
+                tmpTime.strDate = DateValue(CStr(varDate))
                 If varDate.Minute.ToString.Length = 1 Then
                     ' Only the minute is zero-padded, so the hour keeps one digit, as in "9:05".
                     tmpTime.strTime = varDate.Hour & ":0" & varDate.Minute
@@ -88,7 +88,6 @@ Partial Public Class frmMain
                     tmpTime.strTime = varDate.Hour & ":" & varDate.Minute
                 End If
             Case 2
-                tmpTime.strDate = DateValue(CStr(varDate))
                 ' Minute / 5 never lands on a half, so this is plain nearest rounding; minutes 58
                 ' and 59 give 60 and roll into the next hour.
                 AddMin = Math.Round((varDate.Minute / 5)) * 5
@@ -96,13 +95,13 @@ Partial Public Class frmMain
                     varDate = varDate.AddHours(1)
                     AddMin = 0
                 End If
+                tmpTime.strDate = DateValue(CStr(varDate))
                 If AddMin.ToString.Length = 1 Then
                     tmpTime.strTime = varDate.Hour & ":0" & AddMin
                 Else
                     tmpTime.strTime = varDate.Hour & ":" & AddMin
                 End If
             Case 3
-                tmpTime.strDate = DateValue(CStr(varDate))
                 ' Math.Round rounds halves to even, so minute 5 gives 0, minute 15 gives 20 and
                 ' minute 25 also gives 20.
                 AddMin = Math.Round((varDate.Minute / 10)) * 10
@@ -110,13 +109,13 @@ Partial Public Class frmMain
                     varDate = varDate.AddHours(1)
                     AddMin = 0
                 End If
+                tmpTime.strDate = DateValue(CStr(varDate))
                 If AddMin.ToString.Length = 1 Then
                     tmpTime.strTime = varDate.Hour & ":0" & AddMin
                 Else
                     tmpTime.strTime = varDate.Hour & ":" & AddMin
                 End If
             Case 4
-                tmpTime.strDate = DateValue(CStr(varDate))
                 ' Minutes 0-7 give :00, 8-22 :15, 23-37 :30, 38-52 :45, and 53-59 move to the next
                 ' hour's :00.
                 If varDate.Minute <= 7 Then
@@ -131,11 +130,14 @@ Partial Public Class frmMain
                     varDate = varDate.AddHours(1)
                     tmpTime.strTime = varDate.Hour & ":00"
                 End If
-            Case 5
                 tmpTime.strDate = DateValue(CStr(varDate))
+            Case 5
                 If varDate.Minute > 30 Then varDate = varDate.AddHours(1)
+                tmpTime.strDate = DateValue(CStr(varDate))
                 tmpTime.strTime = varDate.Hour & ":00"
             Case 6
+                ' Hours 18 to 23 round to the next day's "0:00".
+                If varDate.Hour >= 18 Then varDate = varDate.AddDays(1)
                 tmpTime.strDate = DateValue(CStr(varDate))
                 ' Hours 6 to 17 map to "12:00" and all others to "0:00".
                 If varDate.Hour >= 6 And varDate.Hour < 18 Then
@@ -144,8 +146,8 @@ Partial Public Class frmMain
                     tmpTime.strTime = "0:00"
                 End If
             Case 7
-                tmpTime.strDate = DateValue(CStr(varDate))
                 If varDate.Hour > 12 Then varDate = varDate.AddDays(1)
+                tmpTime.strDate = DateValue(CStr(varDate))
                 tmpTime.strTime = ""
         End Select
 
@@ -170,14 +172,14 @@ Partial Public Class frmMain
 
             TempStrDout = Convert.ToString(LogData(CurPoint).LogDout, 2)
 
-            If TempStrDout = "0" Then
-                ' Zero has a one-digit binary form, so it is widened to four digits before the
+            If TempStrDout.Length < 4 Then
+                ' A short binary form, such as "0" or "10", is widened to four digits before the
                 ' substring tests.
-                TempStrDout = "0000"
+                TempStrDout = TempStrDout.PadLeft(4, "0"c)
             End If
 
-            ' The binary text has no leading zeros, so indexes 1 and 2 count from the highest set
-            ' bit; 12 gives "1100" and tests its second and third digits.
+            ' The digits are those of the record, so index 1 is AL2 and index 2 is AL1; 12 gives
+            ' "1100" and 2 gives "0010".
             If TempStrDout.Substring(2, 1) = "1" Or TempStrDout.Substring(1, 1) = "1" Then
 
                 AlarmCheck = True
@@ -548,9 +550,8 @@ Partial Public Class frmMain
 
         ReadFile = New System.IO.StreamReader(FileName)
         DatLen = FileLen(FileName) + 1
-        ' The line count is estimated from the file size at 64 bytes per record and rounded to
-        ' ULong; a 6400-byte file gives 6401 / 64 = 100.02, so 100 lines are read.
-        LenByt = DatLen / 64
+        ' The line count is counted from the file, so the last line read is the file's last.
+        LenByt = FileLineCount(FileName)
 
         'ファイル内容を一時保存して解放しメモリを確保
         Dim stream As New System.IO.MemoryStream(DatLen)
@@ -591,7 +592,7 @@ Partial Public Class frmMain
         stream.Dispose()
         ReadFile.Dispose()
 
-        ' The third element is the estimated line count, not a counted one.
+        ' The third element is the counted line count.
         LogFileDate = {FrontDate, LastDate, CStr(LenByt)}
 
     End Function

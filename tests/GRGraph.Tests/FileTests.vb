@@ -24,6 +24,10 @@ Public Class FileTests
                 Assert.False(form.TboxFM.Visible)
                 Assert.True(form.Bar_File_Close.Enabled)
                 Assert.True(TopRow(form, Color.Red) > 0)
+                ' Records shorter than 64 bytes are all read too.
+                form.FileOpen(WriteLog("short.DAT", #2026-08-01 09:00#, 120, lineEnd:=vbLf))
+                Assert.Equal(120L, form.LogLineCount)
+                Assert.Equal("short.DAT", form.st_LogFile.Text)
             End Sub)
     End Sub
 
@@ -59,6 +63,9 @@ Public Class FileTests
                 Assert.Equal(#2026-08-01 10:28#, form.LogData(88).LogDate)
                 Assert.Equal(#2026-08-01 10:29#, form.LogData(89).LogDate)
                 Assert.Equal(0.5D, form.LogData(89).LogMes)
+                Drop(form, WriteLog("a63.DAT", #2026-08-01 09:00#, 60, lineEnd:=vbLf), WriteLog("b63.DAT", #2026-08-01 10:29#, 60, lineEnd:=vbLf))
+                Assert.Equal(149L, form.LogLineCount)
+                Assert.Equal(#2026-08-01 11:28#, form.LogData(148).LogDate)
             End Sub)
     End Sub
 
@@ -72,10 +79,14 @@ Public Class FileTests
                 Drop(form, first, WriteText("j0.DAT"))
                 Drop(form, first, WriteLog("j1rec.DAT", later, 1))
                 Drop(form, first, WriteLog("j2.txt", later, 60))
+                Drop(form, first, Path.Combine(Logs.Folder, "gone.DAT"))
                 Assert.False(form.Bar_File_Close.Enabled)
             End Sub)
         Assert.Equal({"ログ取得間隔 (LoGT)が異なるため、結合できません。", "空のデータファイルが有るため、結合できません。",
-                      "ログデータが少なすぎるため、結合できません。", "ログファイル以外のファイルが有るため、結合できません。"}, Gui.Said)
+                      "ログデータが少なすぎるため、結合できません。", "ログファイル以外のファイルが有るため、結合できません。"}, Gui.Said.Take(4))
+        Assert.Equal(5, Gui.Said.Count)
+        Assert.Contains("gone.DAT", Gui.Said(4))
+        Assert.EndsWith("により結合できません。", Gui.Said(4))
     End Sub
 
     <Fact>

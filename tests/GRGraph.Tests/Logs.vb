@@ -17,15 +17,16 @@ Friend Module Logs
     ''' <summary>
     ''' Writes count records of 64 bytes, CR LF included, from start at the interval in seconds.
     ''' The value steps 0.50, 0.60 … 1.40 and over again, EXT is 7.00, and the alarm bits of
-    ''' record i come from bits(i), "1000" (none) by default.
+    ''' record i come from bits(i), "1000" (none) by default. Another lineEnd gives records of
+    ''' another length.
     ''' </summary>
-    Public Function WriteLog(name As String, start As Date, count As Integer, Optional interval As Integer = 60, Optional bits As Func(Of Integer, String) = Nothing) As String
+    Public Function WriteLog(name As String, start As Date, count As Integer, Optional interval As Integer = 60, Optional bits As Func(Of Integer, String) = Nothing, Optional lineEnd As String = vbCrLf) As String
         Dim file = Path.Combine(Folder, name)
         Using w As New StreamWriter(file)
             For i = 0 To count - 1
                 Dim d = start.AddSeconds(interval * i)
                 Dim record = String.Join(",", d.ToString("yyyy/MM/dd"), d.ToString("HH mm ss"), " ", (0.5 + (i Mod 10) / 10).ToString("0.00"), "12.00", "07.00", "0", "0", "{0}", If(bits Is Nothing, "1000", bits(i)))
-                w.Write(String.Format(record, New String("0"c, 65 - record.Length)) & vbCrLf)
+                w.Write(String.Format(record, New String("0"c, 65 - record.Length)) & lineEnd)
             Next
         End Using
         Return file

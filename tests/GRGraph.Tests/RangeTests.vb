@@ -42,6 +42,10 @@ Public Class RangeTests
                 form.ChkScale.Checked = False
                 Assert.Equal({2D, 0D}, {form.SetFullScale, form.SetOffset})
                 Assert.Equal(top, TopRow(form, Color.Red))
+                ' A zero upper limit is refused and the box shows the current one again.
+                Enter(form, form.FullScaleBox, "0")
+                Assert.Equal(2D, form.SetFullScale)
+                Assert.Equal("2.00", form.FullScaleBox.Text)
                 Enter(form, form.FullScaleBox, "abc")
                 form.FullScaleBox.Text = "2.00"
                 Enter(form, form.OffsetBox, "x")

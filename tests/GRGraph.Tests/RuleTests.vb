@@ -28,7 +28,9 @@ Public Class RuleTests
                 Dim times = {#2026-08-01 09:05:31#, #2026-08-01 09:05:31#, #2026-08-01 09:58:00#, #2026-08-01 09:25:00#, #2026-08-01 09:53:00#, #2026-08-01 09:31:00#, #2026-08-01 07:00:00#, #2026-08-01 13:00:00#}
                 Dim labels = Enumerable.Range(0, 8).Select(Function(scale) form.OmiDT(scale, times(scale)).strTime)
                 Assert.Equal({CStr(TimeValue(times(0))), "9:06", "10:00", "9:20", "10:00", "10:00", "12:00", ""}, labels)
-                Assert.Equal(CStr(DateValue(times(7))), form.OmiDT(7, times(7)).strDate)
+                ' A time rounded into the next day takes that day's date.
+                Assert.Equal(CStr(DateValue(#2026-08-02#)), form.OmiDT(7, times(7)).strDate)
+                Assert.Equal({CStr(DateValue(#2026-08-02#)), "0:00"}, {form.OmiDT(5, #2026-08-01 23:31#).strDate, form.OmiDT(5, #2026-08-01 23:31#).strTime})
             End Sub)
     End Sub
 
@@ -42,6 +44,7 @@ Public Class RuleTests
                 form.SetFullScale = 2D
                 Assert.Equal("3.456", form.FSFormat("3.456"))
                 Assert.Equal("(  7.0)", form.InDenDisp(7D))
+                Assert.Equal({"5.00", "123.0"}, {form.AddDecPoint(5, 2), form.AddDecPoint(123, 1)})
             End Sub)
     End Sub
 
@@ -59,7 +62,7 @@ Public Class RuleTests
 
     <Fact>
     Public Sub AlarmCheckLooksForAlarmBitsInTheWindow()
-        Dim log = WriteLog("bits.DAT", #2026-08-01 09:00#, 120, bits:=Function(i) If(i = 100, "1100", If(i = 50, "0", "1000")))
+        Dim log = WriteLog("bits.DAT", #2026-08-01 09:00#, 120, bits:=Function(i) If(i = 100, "0010", If(i = 50, "0", If(i = 20, "0001", "1000"))))
         Gui.Run(
             Sub(form)
                 form.FileOpen(log)

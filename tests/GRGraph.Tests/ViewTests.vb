@@ -38,6 +38,10 @@ Public Class ViewTests
                 Dim record = form.LogData(CInt(Int(120 * (width \ 2) / width)))
                 Assert.Equal("測定日時:" & record.LogDate & "    測定値:" & record.LogMes & "mg/L", form.lblState.Text)
                 Assert.True(form.PictureSL.Visible)
+                ' A click right of the plot reads the last record.
+                Dim right = CInt(Field(form, "MaxX")) + 5
+                Drag(form, right, 100, right, 100)
+                Assert.Equal("測定日時:" & form.LogData(119).LogDate & "    測定値:" & form.LogData(119).LogMes & "mg/L", form.lblState.Text)
                 form.Bar_Item_EXT.PerformClick()
                 Drag(form, x, 100, x, 100)
                 Assert.EndsWith("   EXT:" & record.LogWat, form.lblState.Text)
@@ -91,6 +95,9 @@ Public Class ViewTests
                 For i = 1 To 13
                     Enter(form, form.FullScaleBox, (1.4 + i / 20).ToString("0.00"))
                 Next
+                Assert.Equal(11, CInt(Field(form, "UndoIndex")))
+                ' Redo at the newest view stays there.
+                Raise(form.BtnPrev, "Click", EventArgs.Empty)
                 Assert.Equal(11, CInt(Field(form, "UndoIndex")))
                 For i = 1 To 10
                     form.BtnUndo.PerformClick()
@@ -146,8 +153,14 @@ Public Class ViewTests
     <Fact>
     Public Sub ExtReadingComesAndGoes()
         Dim log = WriteLog("ext.DAT", #2026-08-01 09:00#, 120)
+        Dim flat = WriteLog("noext.DAT", #2026-08-01 09:00#, 120)
+        File.WriteAllText(flat, File.ReadAllText(flat).Replace(",07.00,", ",01.00,"))
         Gui.Run(
             Sub(form)
+                ' A log without EXT readings offers no EXT trace and takes the range 2 to 12.
+                form.FileOpen(flat)
+                Assert.False(form.Bar_Item_EXT.Enabled)
+                Assert.Equal({2, 12}, {form.EdtData.eFLLo, form.EdtData.eFLUp})
                 form.FileOpen(log)
                 Assert.Equal(-1, TopRow(form, Color.BlueViolet))
                 form.Bar_Item_EXT.PerformClick()
@@ -161,7 +174,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub AlarmContactsComeAndGoWhereTheLogHoldsThem()
-        Dim alarms = WriteLog("al.DAT", #2026-08-01 09:00#, 120, bits:=Function(i) If(i \ 10 = 1, "1010", If(i \ 10 = 3, "1100", "1000")))
+        Dim alarms = WriteLog("al.DAT", #2026-08-01 09:00#, 120, bits:=Function(i) If(i \ 10 = 1, "1010", If(i \ 10 = 3, "0100", "1000")))
         Dim quiet = WriteLog("quiet.DAT", #2026-08-01 09:00#, 120)
         Gui.Run(
             Sub(form)
@@ -169,6 +182,9 @@ Public Class ViewTests
                 form.Bar_Item_Relay.PerformClick()
                 Assert.True(form.Bar_Item_Relay.Checked And form.BtnAL.Checked)
                 Assert.True(TopRow(form, Color.Orange) > 0)
+                ' The AL2 bar of records 30 to 39 lies 10 px above the plot.
+                Dim x = CInt(Field(form, "ZeroX")) + CInt(Field(form, "PlotWidth")) * 35 \ 119
+                Assert.Equal(Color.Orange.ToArgb(), DirectCast(form.Picture1.Image, Bitmap).GetPixel(x, CInt(Field(form, "MaxY")) - 10).ToArgb())
                 Raise(form.BtnAL, "Click", EventArgs.Empty)
                 Assert.False(form.Bar_Item_Relay.Checked)
                 Assert.Equal(-1, TopRow(form, Color.Orange))
