@@ -70,7 +70,7 @@ Partial Public Class frmMain
             Dim ext As String
             ' The last four characters, upper-cased, pick the loader, so only ".DAT" and ".EDT"
             ' are accepted in any letter case. A name shorter than four characters throws, and the
-            ' Catch ends the load silently.
+            ' Catch ends the load with the error's message.
             ext = OpenFileName.Substring(OpenFileName.Length - 4).ToUpper
             If ext = ".DAT" Then
                 MultiFile = Nothing
@@ -143,7 +143,7 @@ Partial Public Class frmMain
             TboxST.Enabled = True
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             ' This runs even when loading exits early or throws, so a failed multi-file drop does
             ' not stick for the next open.
@@ -699,7 +699,7 @@ Partial Public Class frmMain
             Else
                 '入力された文字列を日付にコンバートして内容を同期する
                 'コンバート出来ない場合は現在のindexの日付をセットして再度フォーカスを戻す。
-                If IsDate(DateValue(TboxSD.Text).Date) = False Then
+                If IsDate(TboxSD.Text) = False Then
                     MsgBox("日付を正しく入力してください。", vbSystemModal, "日時指定エラー")
                     TboxSD.Text = LogData(StartCount).LogDate.Date.ToString
                     TboxSD.Select()

@@ -463,7 +463,7 @@ Partial Public Class frmMain
             End If
             ScaleRange = 0
         Else
-            For lngV = 0 To InsetCount
+            For lngV = 0 To InsetCount - 1
                 ' Points are spread evenly by index, not by time. With PlotWidth 600 and 4 points,
                 ' x is 46, 246, 446 and 646.
                 gyValue = CInt(PlotWidth / (InsetCount - 1) * (lngV) + ZeroX)
@@ -499,7 +499,7 @@ Partial Public Class frmMain
 
             'Set ScaleRange
             StartDateTime = DateTime.Parse(LogData(StartCount).LogDate)
-            EndDateTime = DateTime.Parse(LogData(EndCount).LogDate)
+            EndDateTime = DateTime.Parse(LogData(EndCount - 1).LogDate)
             span = EndDateTime.Subtract(StartDateTime)
             ' One second is added so the span counts both end samples. 09:00:00 to 09:59:59 gives
             ' 3600 s and ScaleRange 1.

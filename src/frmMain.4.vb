@@ -241,6 +241,8 @@ Partial Public Class frmMain
         brushGraph.Dispose()
         brushFLgraph.Dispose()
         brushErr.Dispose()
+        StrFont1.Dispose()
+        StrFont2.Dispose()
         ggg.Dispose()
     End Sub
 
@@ -300,7 +302,7 @@ Partial Public Class frmMain
     ''' <param name="e"></param>
     Private Sub Picture1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseDown
         '座標が枠外の時(左横,右横)
-        If e.X < ZeroX Or e.X > MaxX And e.Y < ZeroY Or e.Y > MaxY Then
+        If (e.X < ZeroX Or e.X > MaxX) And (e.Y > ZeroY Or e.Y < MaxY) Then
             '｛　左横　｝ 
             If e.X <= ZeroX Then SelectStart = StartCount
 
@@ -308,10 +310,10 @@ Partial Public Class frmMain
             If e.X >= MaxX Then SelectStart = EndCount
 
             '｛　下横　｝ 
-            If e.Y <= ZeroY Then SelectLower = SetOffset
+            If e.Y >= ZeroY Then SelectLower = SetOffset
 
             '｛　上横　｝ 
-            If e.Y >= MaxY Then SelectLower = SetFullScale
+            If e.Y <= MaxY Then SelectLower = SetFullScale
 
         ElseIf (e.X < ZeroX Or e.X > MaxX) Then
             'ｖ軸のX座標が範囲外の時(左横,右横)
@@ -322,14 +324,14 @@ Partial Public Class frmMain
             '｛　右横　｝ 
             If e.X >= MaxX Then SelectStart = EndCount
 
-        ElseIf (e.Y < ZeroY Or e.Y > MaxY) Then
+        ElseIf (e.Y > ZeroY Or e.Y < MaxY) Then
             'ｖ軸のY座標が範囲外の時(下横,上横)
 
             '｛　下横　｝ 
-            If e.Y <= ZeroY Then SelectLower = SetOffset
+            If e.Y >= ZeroY Then SelectLower = SetOffset
 
             '｛　上横　｝ 
-            If e.Y >= MaxY Then SelectLower = SetFullScale
+            If e.Y <= MaxY Then SelectLower = SetFullScale
 
         Else
             '通常の時
@@ -412,8 +414,8 @@ Partial Public Class frmMain
                 ViewPosX = 0
                 CurPosX = 0
                 PictureSL.Visible = False
-                MouseDClickCheck = False
             End If
+            MouseDClickCheck = False
 
         Else
             ' A release within 1 px of the press counts as a click that reads a point, not a

@@ -411,10 +411,11 @@ Private Const xlMaxsize As Int32 = 65000&
             Exit Sub
         End If
 
+        Dim st As StreamReader = Nothing
         Try
             Dim temp(1) As String
 
-            Dim st As StreamReader = New StreamReader(CfgFileName)
+            st = New StreamReader(CfgFileName)
 
             Do Until st.EndOfStream
                 With EdtData
@@ -535,10 +536,11 @@ Private Const xlMaxsize As Int32 = 65000&
             EDTBoolean = True
 
         Catch ex As Exception
-            ' Any read or parse failure leaves EDTBoolean False. Values already assigned to
-            ' EdtData before the failure remain.
+            ' Any read or parse failure leaves EDTBoolean False and closes the file. Values
+            ' already assigned to EdtData before the failure remain.
             MsgBox(ex.Message & "によりファイルを読み込めませんでした。", MsgBoxStyle.SystemModal, "設定ファイル読込みエラー")
             EDTBoolean = False
+            If st IsNot Nothing Then st.Close()
         End Try
         GC.Collect()
     End Sub
@@ -750,14 +752,15 @@ LogOut:
 
                     rtStreamReadDAT = New StreamReader(LogFileName)
 
-                    ' Jfile is the running end position for ReadCount. Stepping ReadCount back by
-                    ' one after each file sets where the next file starts.
+                    ' Jfile is the running end position for ReadCount, and the loop reads up to
+                    ' and including it, so a file of n lines moves it on by n - 1. Stepping
+                    ' ReadCount back by one after each file sets where the next file starts.
                     For i = 1 To FileCount
 
                         If i <> FileCount Then
-                            Jfile += xlMaxsize
+                            Jfile += xlMaxsize - 1
                         Else
-                            Jfile += SaveLineCount - FileCount
+                            Jfile += SaveLineCount - 1
                         End If
 
                         Dim FileTenk As String

@@ -56,9 +56,9 @@ Partial Public Class frmMain
 
         Dim PrnA4Size As SizeF '// A4の印刷物理距離
         Dim SetA4Size As SizeF '// 設定ページサイズの物理距離
-        ' Both sizes come from the default printer's paper list. The layout below is measured in
+        ' Both sizes come from the chosen printer's paper list. The layout below is measured in
         ' A4 units and scaled to the chosen sheet.
-        For Each ps As PaperSize In New PrinterSettings().PaperSizes
+        For Each ps As PaperSize In PD.PrinterSettings.PaperSizes
             Dim PsKind As PaperKind = ps.Kind
             If PsKind = SelPageSize Then
                 SetA4Size = New SizeF(ps.Width, ps.Height)
@@ -304,7 +304,7 @@ Partial Public Class frmMain
 
         ' This rule separates the chart from the listing and follows the same Freeh shift.
         gx.DrawLine(Pens.Black, New System.Drawing.Point(Area.Left, Area.Bottom / 2 + Freeh), _
-                                New System.Drawing.Point(Area.Right - Area.Left, Area.Bottom / 2 + Freeh))
+                                New System.Drawing.Point(Area.Right, Area.Bottom / 2 + Freeh))
 
 
         If Bar_Item_Cont.Checked = True Then
@@ -410,7 +410,7 @@ Partial Public Class frmMain
                 gx.DrawString("下限警報濃度     : " & .eAL2 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * 11)
                 gx.DrawString("4mA出力時の濃度  : " & .eC4 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * xlInsideHorizontal)
                 gx.DrawString("20mA出力時の濃度 : " & .eC20 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * 13)
-                gx.DrawString("測定インターバル : " & .ePInt & "min", font, Brushes.Black, LocX, LocY + Offset * 14)
+                gx.DrawString("測定インターバル : " & .eInter & "min", font, Brushes.Black, LocX, LocY + Offset * 14)
                 gx.DrawString("測定開始遅延時間 : " & .eDt & "sec", font, Brushes.Black, LocX, LocY + Offset * 15)
                 gx.DrawString("測定継続時間     : " & .eCt & "min", font, Brushes.Black, LocX, LocY + Offset * 16)
                 If .eAFL = "警報機能OFF" Then
@@ -447,8 +447,7 @@ Partial Public Class frmMain
             WString = IIf(SearchSpan.Days > 0, CStr(SearchSpan.Days) & "日 ", "") & _
                        IIf(SearchSpan.Hours > 0, CStr(SearchSpan.Hours) & "時間 " & CStr(SearchSpan.Minutes) & "分", CStr(SearchSpan.Minutes) & "分間")
             gx.DrawString("記録時間    　：" & WString, font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 7)
-            ' Subtraction binds tighter than &, so this prints LogLineCount - 1.
-            gx.DrawString("総データ数　　：" & LogLineCount - 1, font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 8)
+            gx.DrawString("総データ数　　：" & LogLineCount, font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 8)
 
             gx.DrawString("印刷データ範囲", font, Brushes.Black, LocX, LocY + Offset * 10)
             gx.DrawString("グラフ上限値　：" & FullScaleBox.Text & "mg/L", font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 11)
