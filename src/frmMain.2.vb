@@ -123,9 +123,10 @@ Partial Public Class frmMain
             Bar_Color.Enabled = True
 
             ' A log without EXT readings leaves the range blank, as 0 to 0: it takes 2 to 12.
-            If EdtData.eFLUp = 0 Then EdtData.eFLLo = 2
-
-            If EdtData.eFLUp = 0 Then EdtData.eFLUp = xlInsideHorizontal
+            If EdtData.eFLUp = 0 Then
+                EdtData.eFLLo = 2
+                EdtData.eFLUp = xlInsideHorizontal
+            End If
 
             ControlEnableCheck()
             ' Every undo slot records LogLineCount, SetOffset and SetFullScale as they stand at

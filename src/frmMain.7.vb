@@ -170,16 +170,10 @@ Partial Public Class frmMain
         ' EndCount.
         Do While CurPoint <> EndCount
 
-            TempStrDout = Convert.ToString(LogData(CurPoint).LogDout, 2)
-
-            If TempStrDout.Length < 4 Then
-                ' A short binary form, such as "0" or "10", is widened to four digits before the
-                ' substring tests.
-                TempStrDout = TempStrDout.PadLeft(4, "0"c)
-            End If
-
-            ' The digits are those of the record, so index 1 is AL2 and index 2 is AL1; 12 gives
-            ' "1100" and 2 gives "0010".
+            ' A short binary form, such as "0" or "10", is widened to the record's four digits
+            ' before the substring tests, so index 1 is AL2 and index 2 is AL1; 12 gives "1100"
+            ' and 2 gives "0010".
+            TempStrDout = Convert.ToString(LogData(CurPoint).LogDout, 2).PadLeft(4, "0"c)
             If TempStrDout.Substring(2, 1) = "1" Or TempStrDout.Substring(1, 1) = "1" Then
 
                 AlarmCheck = True
