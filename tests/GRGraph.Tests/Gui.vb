@@ -20,31 +20,54 @@ Friend Module Gui
         Return Sub(f) f.DialogResult = result
     End Function
 
+    ''' <summary>
+    ''' The one STA thread that runs every test's window, as the program has one UI thread: Mono's
+    ''' Windows Forms and its text drawing keep state per thread.
+    ''' </summary>
+    Private ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
+    Private ReadOnly UiThread As Thread = StartUiThread()
+
+    Private Function StartUiThread() As Thread
+        Dim ui As New Thread(
+            Sub()
+                For Each job In Jobs.GetConsumingEnumerable()
+                    job()
+                Next
+            End Sub) With {.IsBackground = True}
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Return ui
+    End Function
+
     Public Sub Run(body As Action(Of frmMain))
         Dim failure As Exception = Nothing
         Answers.Clear()
         Said.Clear()
-        Dim ui As New Thread(
-            Sub()
-                Dim main As frmMain = Nothing
-                Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
-                AddHandler ticker.Tick, Sub() AnswerDialogs(main)
-                ticker.Start()
-                Try
-                    main = New frmMain
-                    main.Show()
-                    Said.Clear()
-                    body(main)
-                Catch ex As Exception
-                    failure = ex
-                Finally
-                    ticker.Dispose()
-                    If main IsNot Nothing Then main.Dispose()
-                End Try
-            End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.Start()
-        ui.Join()
+        Using done As New ManualResetEventSlim
+            Jobs.Add(
+                Sub()
+                    Dim main As frmMain = Nothing
+                    Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
+                    AddHandler ticker.Tick, Sub() AnswerDialogs(main)
+                    ticker.Start()
+                    Try
+                        main = New frmMain
+                        main.Show()
+                        Said.Clear()
+                        body(main)
+                    Catch ex As Exception
+                        failure = ex
+                    Finally
+                        ticker.Dispose()
+                        If main IsNot Nothing Then main.Dispose()
+                        ' The drawing objects the test left are finalized now, not during the next test.
+                        GC.Collect()
+                        GC.WaitForPendingFinalizers()
+                        done.Set()
+                    End Try
+                End Sub)
+            done.Wait()
+        End Using
         If failure IsNot Nothing Then Throw New Exception(failure.Message & " (boxes: " & String.Join(" / ", Said) & ")", failure)
     End Sub
 
