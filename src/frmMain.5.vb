@@ -700,7 +700,7 @@ LogOut:
 
         DirectryNameS = LogFileName.Substring(0, LogFileName.LastIndexOfAny({"\"c, "/"c}))
 
-        FileCommonName = LogFileName.Remove(0, LogFileName.LastIndexOfAny({"\"c, "/"c}) + 1)
+        FileCommonName = FileNameExt(LogFileName)
         ' The base name is cut at its first dot, so "run.a.DAT" gives "run".
         FileCommonName = FileCommonName.Remove(FileCommonName.IndexOf("."), FileCommonName.Length - FileCommonName.IndexOf("."))
 
