@@ -21,22 +21,22 @@ Friend Module Gui
     End Function
 
     ''' <summary>
-    ''' The one STA thread that runs every test's window, as the program has one UI thread: Mono's
-    ''' Windows Forms and its text drawing keep state per thread.
+    ''' The queue of the one STA thread that runs every test's window, as the program has one UI
+    ''' thread: Mono's Windows Forms and its text drawing keep state per thread.
     ''' </summary>
-    Private ReadOnly Jobs As New Concurrent.BlockingCollection(Of Action)
-    Private ReadOnly UiThread As Thread = StartUiThread()
+    Private ReadOnly Jobs As Concurrent.BlockingCollection(Of Action) = StartUiThread()
 
-    Private Function StartUiThread() As Thread
+    Private Function StartUiThread() As Concurrent.BlockingCollection(Of Action)
+        Dim queue As New Concurrent.BlockingCollection(Of Action)
         Dim ui As New Thread(
             Sub()
-                For Each job In Jobs.GetConsumingEnumerable()
+                For Each job In queue.GetConsumingEnumerable()
                     job()
                 Next
             End Sub) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        Return ui
+        Return queue
     End Function
 
     Public Sub Run(body As Action(Of frmMain))
