@@ -125,7 +125,7 @@ Partial Public Class frmMain
             ' A log without EXT readings leaves the range blank, as 0 to 0: it takes 2 to 12.
             If EdtData.eFLUp = 0 Then
                 EdtData.eFLLo = 2
-                EdtData.eFLUp = xlInsideHorizontal
+                EdtData.eFLUp = 12
             End If
 
             ControlEnableCheck()
@@ -525,7 +525,7 @@ Partial Public Class frmMain
 
     Sub ClearUndo()
         UndoData = Nothing
-        ReDim UndoData(xlInsideHorizontal - 1)
+        ReDim UndoData(11)
         UndoIndex = 0
         UndoData(0).SUM = False
         Dim i As Integer

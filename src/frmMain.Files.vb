@@ -14,11 +14,6 @@ Private SelectStart, _
         SelectEnd, _
         LineCount As Long
 ''' <summary>
-''' Upper measurement bound used for small output signals. It equals the threshold of 12 in
-''' LoadDATData.
-''' </summary>
-Private Const xlInsideHorizontal As Int32 = &HC&
-''' <summary>
 ''' Lines per split file, and also the size above which split save is enabled.
 ''' </summary>
 Private Const xlMaxsize As Int32 = 65000&
@@ -335,13 +330,13 @@ Private Const xlMaxsize As Int32 = 65000&
                 .eLine = CInt(LogLineCount)
                 SetLogTime = .eLogT
                 ' The measurement range is set only while EXTDataNothing is False: above 12 it
-                ' spans 0 to 100, otherwise 2 to xlInsideHorizontal, which is 12.
+                ' spans 0 to 100, otherwise 2 to 12.
                 If EXTDataNothing = False Then
                     If SetOutSIG > 12 Then
                         .eFLUp = 100
                         .eFLLo = 0
                     Else
-                        .eFLUp = xlInsideHorizontal
+                        .eFLUp = 12
                         .eFLLo = 2
                     End If
                 End If
@@ -708,7 +703,7 @@ LogOut:
         Jfile = 0
 
         'データロード時の行数が一定行数を超えている場合のみ 65000行に満たない場合は分割しない
-        If LogLineCount > 65000 Then
+        If LogLineCount > xlMaxsize Then
             ' Lines are counted into files of xlMaxsize each. Afterwards Jfile holds the lines
             ' left for the last file; for example, 140,000 lines give 3 files with 10,000 lines in
             ' the last one.
@@ -724,7 +719,7 @@ LogOut:
             ' A last part under 500 lines is merged into the previous file, so 130,200 lines give
             ' 2 files instead of 3.
             If Jfile < 500 Then
-                SaveLineCount = 65000 + Jfile
+                SaveLineCount = xlMaxsize + Jfile
                 Jfile = 0
                 FileCount -= 1
             Else

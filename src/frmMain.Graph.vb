@@ -67,23 +67,22 @@ Partial Public Class frmMain
                     ggg.DrawString(strBuf, StrFont1, brushGraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width, CSng(Tick - StepBC))
                     If EXTEnable = True Then
                         strBuf = InDenDisp(EdtData.eFLLo)
-                        ' xlInsideHorizontal only serves here as a 12 px drop that puts the
-                        ' EXT value under the main value.
-                        ggg.DrawString(strBuf, StrFont2, brushFLgraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width + 2, CSng(Tick - StepBC + xlInsideHorizontal))
+                        ' The EXT value is drawn 12 px under the main value.
+                        ggg.DrawString(strBuf, StrFont2, brushFLgraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width + 2, CSng(Tick - StepBC + 12))
                     End If
                 ElseIf LTick = 20 Then
                     strBuf = DisplayValFormat(EdtData.eC20, SetFullScale)
                     ggg.DrawString(strBuf, StrFont1, brushGraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width, CSng(Tick - StepBC))
                     If EXTEnable = True Then
                         strBuf = InDenDisp(EdtData.eFLUp)
-                        ggg.DrawString(strBuf, StrFont2, brushFLgraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width + 2, CSng(Tick - StepBC + xlInsideHorizontal))
+                        ggg.DrawString(strBuf, StrFont2, brushFLgraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width + 2, CSng(Tick - StepBC + 12))
                     End If
                 Else
                     strBuf = DisplayValFormat(EdtData.eC20, (SetFullScale - SetOffset) / 20 * LTick + SetOffset)
                     ggg.DrawString(strBuf, StrFont1, brushGraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width, CSng(Tick - StepBC))
                     If EXTEnable = True Then
                         strBuf = InDenDisp((EdtData.eFLUp - EdtData.eFLLo) / 20 * LTick + EdtData.eFLLo)
-                        ggg.DrawString(strBuf, StrFont2, brushFLgraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width + 2, CSng(Tick - StepBC + xlInsideHorizontal))
+                        ggg.DrawString(strBuf, StrFont2, brushFLgraph, CSng(ShiftLeft) - ggg.MeasureString(strBuf, StrFont1).Width + 2, CSng(Tick - StepBC + 12))
                     End If
                 End If
             End If

@@ -393,9 +393,7 @@ Partial Public Class frmMain
                 gx.DrawString("制御出力周期     : " & "-", font, Brushes.Black, LocX, LocY + Offset * 9)
                 gx.DrawString("上限警報濃度     : " & "-", font, Brushes.Black, LocX, LocY + Offset * 10)
                 gx.DrawString("下限警報濃度     : " & "-", font, Brushes.Black, LocX, LocY + Offset * 11)
-                ' xlInsideHorizontal is 12, so this line is row 12 of the listing, between rows 11
-                ' and 13; changing that constant moves these rows.
-                gx.DrawString("4mA出力時の濃度  : " & "-", font, Brushes.Black, LocX, LocY + Offset * xlInsideHorizontal)
+                gx.DrawString("4mA出力時の濃度  : " & "-", font, Brushes.Black, LocX, LocY + Offset * 12)
                 gx.DrawString("20mA出力時の濃度 : " & "-", font, Brushes.Black, LocX, LocY + Offset * 13)
                 gx.DrawString("測定インターバル : " & "-", font, Brushes.Black, LocX, LocY + Offset * 14)
                 gx.DrawString("測定開始遅延時間 : " & "-", font, Brushes.Black, LocX, LocY + Offset * 15)
@@ -408,7 +406,7 @@ Partial Public Class frmMain
                 gx.DrawString("制御出力周期     : " & .ePInt & "sec", font, Brushes.Black, LocX, LocY + Offset * 9)
                 gx.DrawString("上限警報濃度     : " & .eAL1 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * 10)
                 gx.DrawString("下限警報濃度     : " & .eAL2 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * 11)
-                gx.DrawString("4mA出力時の濃度  : " & .eC4 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * xlInsideHorizontal)
+                gx.DrawString("4mA出力時の濃度  : " & .eC4 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * 12)
                 gx.DrawString("20mA出力時の濃度 : " & .eC20 & "mg/L", font, Brushes.Black, LocX, LocY + Offset * 13)
                 gx.DrawString("測定インターバル : " & .eInter & "min", font, Brushes.Black, LocX, LocY + Offset * 14)
                 gx.DrawString("測定開始遅延時間 : " & .eDt & "sec", font, Brushes.Black, LocX, LocY + Offset * 15)
@@ -451,8 +449,7 @@ Partial Public Class frmMain
 
             gx.DrawString("印刷データ範囲", font, Brushes.Black, LocX, LocY + Offset * 10)
             gx.DrawString("グラフ上限値　：" & FullScaleBox.Text & "mg/L", font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 11)
-            ' Row 12 again through xlInsideHorizontal.
-            gx.DrawString("グラフ下限値　：" & OffsetBox.Text & "mg/L", font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * xlInsideHorizontal)
+            gx.DrawString("グラフ下限値　：" & OffsetBox.Text & "mg/L", font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 12)
 
             gx.DrawString("印刷開始日時　：" & LogData(StartCount).LogDate, font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 13)
             gx.DrawString("印刷終了日時　：" & LogData(EndCount - 1).LogDate, font, Brushes.Black, LocX + Offset2X * 2, LocY + Offset * 14)

@@ -51,10 +51,9 @@ Partial Public Class frmMain
 
     Dim InsetCount As Long
     ''' <summary>
-    ''' Holds 12 entries, indexes 0 to 11. The depth follows the value of xlInsideHorizontal, so
-    ''' changing that constant changes the undo depth.
+    ''' Holds 12 entries, indexes 0 to 11.
     ''' </summary>
-    Dim UndoData(xlInsideHorizontal - 1) As UNDO_DATA
+    Dim UndoData(11) As UNDO_DATA
     Dim InnerSelect As Long
     Dim SelectLower As Decimal, SelectUpper As Decimal
     Dim InnSelY As Decimal
