@@ -81,8 +81,6 @@ Partial Public Class frmMain
                     ' An empty file is rejected before LogFileName changes, so the current graph
                     ' stays as it is.
                     If FileLen(OpenFileName) = 0 Then
-                        Dim bfiledata As Integer
-                        bfiledata = FileLen(OpenFileName)
                         MsgBox("このログファイルは空です。", vbSystemModal)
                         Exit Sub
                     End If
@@ -95,7 +93,6 @@ Partial Public Class frmMain
                     LogFileName = OpenFileName
                     ' This gives one slot per dropped file: the upper bound is Length - 1.
                     MultiFile = New MultiFilesDateTime(LogFileNames.Length - 1) {}
-                    ext = OpenFileName.Substring(OpenFileName.Length - 4).ToUpper
                     If MultiLogCheck() = False Then Exit Sub
                     LoadDATData()
                     If FileLoadCheck = False Then Exit Sub
@@ -377,7 +374,6 @@ Partial Public Class frmMain
             End If
             ' For example, a 1000 x 800 window gives a panel and picture of 972 x 570, with
             ' lblState at top 723.
-            Dim WPicture1 As Integer = CLRect.Right - 28
             WPanel1 = CLRect.Right - 28
             HPanel1 = CLRect.Bottom - 230
 
@@ -387,9 +383,9 @@ Partial Public Class frmMain
 
             '画面の最小幅がWindowsで自動的に決定されてしまうので、
             '最小幅で描画されるコントロールについては大きさを拡大してオーバーフローしないようにする。
-            Picture1.Width = WPicture1
+            Picture1.Width = WPanel1
             Picture1.Height = HPanel1
-            PictureSL.Width = WPicture1
+            PictureSL.Width = WPanel1
             PictureSL.Height = HPanel1
 
 
@@ -624,7 +620,7 @@ Partial Public Class frmMain
                 MsgBox("日時を正しく指定して下さい。", vbExclamation, "日時指定エラー")
                 DataTime = LogData(StartCount).LogDate
                 '開始日付、開始時刻をデフォルトに切り替え
-                TboxSD.Text = FormatDateTime(DataTime, vbShortDate).ToString
+                TboxSD.Text = FormatDateTime(DataTime, vbShortDate)
                 TboxST.Text = DataTime.TimeOfDay.ToString
                 Exit Sub
             End If
@@ -635,14 +631,14 @@ Partial Public Class frmMain
                 MsgBox("指定日時がログ取得開始日時よりも古いです。" & vbCr & "ログ記録日時の範囲で指定してください。", vbOKOnly)
                 DataTime = LogData(StartCount).LogDate
                 '開始日付、開始時刻をデフォルトに切り替え
-                TboxSD.Text = FormatDateTime(DataTime, vbShortDate).ToString
+                TboxSD.Text = FormatDateTime(DataTime, vbShortDate)
                 TboxST.Text = DataTime.TimeOfDay.ToString
                 newCount = StartCount
             ElseIf LogData(LogLineCount - 1).LogDate < DataTime Then
                 MsgBox("指定日時がログ取得最終日時よりも新しい。" & vbCr & "ログ記録日時の範囲で指定してください。", vbOKOnly)
                 DataTime = LogData(StartCount).LogDate
                 '開始日付、開始時刻をデフォルトに切り替え
-                TboxSD.Text = FormatDateTime(DataTime, vbShortDate).ToString
+                TboxSD.Text = FormatDateTime(DataTime, vbShortDate)
                 TboxST.Text = DataTime.TimeOfDay.ToString
                 newCount = StartCount
             Else

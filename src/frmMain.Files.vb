@@ -80,7 +80,7 @@ Private Const xlMaxsize As Int32 = 65000&
             Else
                 ' For joined files, LogLineCount comes from MultiLogCheck and already includes the
                 ' gap rows between files.
-                RLe = CLng(LogLineCount)
+                RLe = LogLineCount
             End If
 
             LineCount = CLng(RLe)
@@ -135,7 +135,7 @@ Private Const xlMaxsize As Int32 = 65000&
                 Dim rtStreamReadDAT As StreamReader = _
                                         New StreamReader(ReadFileName)
 
-                FileSize = CLng(FileLen(ReadFileName) + 1)
+                FileSize = FileLen(ReadFileName) + 1
 
                 Dim ms As MemoryStream = _
                                         New MemoryStream(FileSize)
@@ -146,8 +146,6 @@ Private Const xlMaxsize As Int32 = 65000&
                 'ログファイルの１行をストリームから読込む
 
                 'データカウンタの初期化
-                ms.Seek(0, SeekOrigin.Begin)
-                rtStreamReadDAT = New StreamReader(ms)
                 ' RLe counts lines of the current file only, while RLPos keeps running, so each
                 ' file's records follow the previous file and its gap rows.
                 RLe = 0

@@ -22,7 +22,6 @@ Partial Public Class frmMain
         Dim StrFont1 As Font = New Font("MS UI Gothic", 9)
         Dim StrFont2 As Font = New Font("MS UI Gothic", 9)
         Dim ggg As Graphics = Graphics.FromImage(Picture1.Image)
-        Dim GbPen As Pen = New Pen(Color.Green)
         Dim GbBrush As SolidBrush = New SolidBrush(Color.FromArgb(64, Color.SkyBlue))
 
         Dim penGraph As Pen = New Pen(Color.FromArgb(LineColor.Mes))
@@ -91,7 +90,7 @@ Partial Public Class frmMain
         Tick = ZeroY + 1
 
         'X軸の時間は日付の区切りメモリ
-        Omiset = OmiDT(ScaleRange, LogData(CInt(StartCount)).LogDate)
+        Omiset = OmiDT(ScaleRange, LogData(StartCount).LogDate)
         ' With one point there is a single tick at the centre of the axis.
         If InsetCount <= 1 Then
             LogCount = CInt((PlotWidth / 2) + ZeroX)
@@ -110,7 +109,7 @@ Partial Public Class frmMain
                 ggg.DrawLine(Pens.LightGray, CSng(LogCount), CSng(ZeroY), CSng(LogCount), CSng(MaxY))
                 ' The label just before the last tick is skipped so it cannot overlap the end
                 ' label; e.g. InsetCount 12 gives StepBC 11 and labels at 0, 5 and 11.
-                If (LTick = 0) Or CBool((LTick Mod 5 = 0) And (LTick <> StepBC - 1)) Or (LTick = StepBC) Then
+                If (LTick = 0) Or ((LTick Mod 5 = 0) And (LTick <> StepBC - 1)) Or (LTick = StepBC) Then
                     Dim dbStep As Long
                     If LTick = StepBC Then
                         dbStep = EndCount - 1
@@ -118,7 +117,7 @@ Partial Public Class frmMain
                         dbStep = CLng(StartCount + ((InsetCount - 1) / StepBC * LTick))
                     End If
                     ggg.DrawLine(Pens.Gray, CSng(LogCount), CSng(ZeroY), CSng(LogCount), CSng(MaxY))
-                    Omiset = OmiDT(ScaleRange, LogData(CInt(dbStep)).LogDate)
+                    Omiset = OmiDT(ScaleRange, LogData(dbStep).LogDate)
                     Dim size1 As SizeF
                     size1 = ggg.MeasureString(Omiset.strDate, StrFont1)
                     ggg.DrawString(Omiset.strDate, StrFont1, Brushes.Black, CSng(LogCount) - size1.Width / 2, CSng(Tick + 16))
@@ -142,7 +141,7 @@ Partial Public Class frmMain
                         dbStep = CLng(StartCount + ((InsetCount - 1) / StepBC * LTick))
                     End If
                     ggg.DrawLine(Pens.Gray, CSng(LogCount), CSng(ZeroY), CSng(LogCount), CSng(MaxY))
-                    Omiset = OmiDT(ScaleRange, LogData(CInt(dbStep)).LogDate)
+                    Omiset = OmiDT(ScaleRange, LogData(dbStep).LogDate)
                     Dim size2 As SizeF
                     size2 = ggg.MeasureString(Omiset.strDate, StrFont1)
                     ggg.DrawString(Omiset.strDate, StrFont1, Brushes.Black, CSng(LogCount) - size2.Width / 2, CSng(Tick + 16))
@@ -188,10 +187,10 @@ Partial Public Class frmMain
         ' A single point is drawn as a rectangle because Graphics.DrawLines needs at least two
         ' points.
         If InsetCount <= 1 Then
-            lblState.Text = "測定日時:" & LogData(CInt(StartCount)).LogDate & _
-                            "    測定値:" & LogData(CInt(StartCount)).LogMes & "mg/L"
-            TboxSD.Text = DateValue(LogData(CInt(StartCount)).LogDate)
-            TboxST.Text = TimeValue(LogData(CInt(StartCount)).LogDate)
+            lblState.Text = "測定日時:" & LogData(StartCount).LogDate & _
+                            "    測定値:" & LogData(StartCount).LogMes & "mg/L"
+            TboxSD.Text = DateValue(LogData(StartCount).LogDate)
+            TboxST.Text = TimeValue(LogData(StartCount).LogDate)
             If EXTEnable = True Then
                 ggg.FillRectangle(brushFLgraph, GFLShare)
             End If
@@ -233,7 +232,6 @@ Partial Public Class frmMain
         End If
 
         GbBrush.Dispose()
-        GbPen.Dispose()
         penGraph.Dispose()
         penFLGraph.Dispose()
         penErr.Dispose()
@@ -400,8 +398,8 @@ Partial Public Class frmMain
                     ' Only the start moves; EndCount stays, e.g. StartCount 100, EndCount 400,
                     ' PlotWidth 600 and 200 px right of the axis give 200.
                     StartCount = CLng((CDbl(EndCount - StartCount) / PlotWidth) * (ViewPosX - ZeroX) + StartCount)
-                    TboxSD.Text = DateValue(LogData(CInt(StartCount)).LogDate)
-                    TboxST.Text = TimeValue(LogData(CInt(StartCount)).LogDate)
+                    TboxSD.Text = DateValue(LogData(StartCount).LogDate)
+                    TboxST.Text = TimeValue(LogData(StartCount).LogDate)
                     InnerSelect = SelectEnd - SelectStart
                     InsetCount = EndCount - StartCount
                     LblLine.Text = InsetCount & " / " & LogLineCount
@@ -425,19 +423,19 @@ Partial Public Class frmMain
                 ' edge and read the first or last record; EndCount is exclusive.
                 If ViewPosX < ZeroX Then
                     ViewPosX = ZeroX
-                    Reader = "測定日時:" & LogData(CInt(StartCount)).LogDate & _
-                             "    測定値:" & LogData(CInt(StartCount)).LogMes & "mg/L"
+                    Reader = "測定日時:" & LogData(StartCount).LogDate & _
+                             "    測定値:" & LogData(StartCount).LogMes & "mg/L"
                     If EXTEnable = True Then
-                        lblState.Text = Reader & "   EXT:" & LogData(CInt(StartCount)).LogWat
+                        lblState.Text = Reader & "   EXT:" & LogData(StartCount).LogWat
                     Else
                         lblState.Text = Reader
                     End If
                 ElseIf ViewPosX >= MaxX Then
                     ViewPosX = MaxX
-                    Reader = "測定日時:" & LogData(CInt(EndCount - 1)).LogDate & _
-                             "    測定値:" & LogData(CInt(EndCount - 1)).LogMes & "mg/L"
+                    Reader = "測定日時:" & LogData(EndCount - 1).LogDate & _
+                             "    測定値:" & LogData(EndCount - 1).LogMes & "mg/L"
                     If EXTEnable = True Then
-                        lblState.Text = Reader & "   EXT:" & LogData(CInt(EndCount - 1)).LogWat
+                        lblState.Text = Reader & "   EXT:" & LogData(EndCount - 1).LogWat
                     Else
                         lblState.Text = Reader
                     End If
@@ -446,13 +444,13 @@ Partial Public Class frmMain
                     ' Int floors, so a click maps to the record at or before it, e.g. 300
                     ' records over 600 px, 301 px in gives offset 150.
                     ReadArr = CLng(Int((EndCount - StartCount) * (ViewPosX - ZeroX) / PlotWidth) + StartCount)
-                    lblState.Text = "測定日時:" & LogData(CInt(ReadArr)).LogDate & _
-                                    "    測定値:" & LogData(CInt(ReadArr)).LogMes & "mg/L" & _
-                                    "    pH:" & LogData(CInt(ReadArr)).LogWat
-                    Reader = "測定日時:" & LogData(CInt(ReadArr)).LogDate & _
-                             "    測定値:" & LogData(CInt(ReadArr)).LogMes & "mg/L"
+                    lblState.Text = "測定日時:" & LogData(ReadArr).LogDate & _
+                                    "    測定値:" & LogData(ReadArr).LogMes & "mg/L" & _
+                                    "    pH:" & LogData(ReadArr).LogWat
+                    Reader = "測定日時:" & LogData(ReadArr).LogDate & _
+                             "    測定値:" & LogData(ReadArr).LogMes & "mg/L"
                     If EXTEnable = True Then
-                        lblState.Text = Reader & "   EXT:" & LogData(CInt(ReadArr)).LogWat
+                        lblState.Text = Reader & "   EXT:" & LogData(ReadArr).LogWat
                     Else
                         lblState.Text = Reader
                     End If
@@ -544,8 +542,8 @@ Partial Public Class frmMain
                 ' boxes follow the new start.
                 StartCount = SelectStart
                 EndCount = SelectEnd
-                TboxSD.Text = DateValue(LogData(CInt(StartCount)).LogDate)
-                TboxST.Text = TimeValue(LogData(CInt(StartCount)).LogDate)
+                TboxSD.Text = DateValue(LogData(StartCount).LogDate)
+                TboxST.Text = TimeValue(LogData(StartCount).LogDate)
 
                 '新規(スケールを変更しない時)
                 If ChkScale.Checked = True Then

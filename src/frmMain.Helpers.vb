@@ -152,7 +152,6 @@ Partial Public Class frmMain
         End Select
 
         OmiDT = tmpTime
-        Exit Function
     End Function
 
 
@@ -191,7 +190,7 @@ Partial Public Class frmMain
     ''' 読込んだログデータの記録期間からグラフ倍率を有効にする
     ''' </summary>
     ''' <remarks>読込んだログデータの記録期間からグラフ倍率を有効にする</remarks>
-    Public Function LogLevelCheck() As Integer
+    Public Sub LogLevelCheck()
 
         '読込んだログデータの記録期間からグラフ倍率を有効にする
         Dim CheckTime As TimeSpan       '記録データの期間
@@ -232,7 +231,7 @@ Partial Public Class frmMain
             ScaleComboBox.Items.Add("30日")
         End If
 
-    End Function
+    End Sub
 
     ''' <summary>
     ''' もとの値と要素の値からフォーマットを戻す
@@ -248,7 +247,7 @@ Partial Public Class frmMain
         Dim TmpDec As Decimal       '入力された数値(コンバート用)
 
         '入力された数値の小数点以下の桁数取得（整数なら0以下）
-        FormatPoint = InStrRev(OrgVal.ToString, ".")
+        FormatPoint = InStrRev(OrgVal, ".")
         If FormatPoint >= 1 Then
             ' Counts digits after the last dot; "12.345" gives 6 - 3 = 3, so ElmVal is shown with
             ' "n3".
@@ -280,7 +279,6 @@ Partial Public Class frmMain
         End If
 
         DisplayValFormat = strTmp
-        Exit Function
 
     End Function
     ''' <summary>
@@ -322,7 +320,7 @@ Partial Public Class frmMain
         Dim DisplayPoint As Integer     '元の値の小数点以下の桁数
         Dim FullSPoint As Integer       'フルスケールの小数点以下の桁数
 
-        DisplayPoint = CheckVal.ToString.IndexOf(".")
+        DisplayPoint = CheckVal.IndexOf(".")
 
         ' A full scale without decimals leaves CheckVal unchanged, even if CheckVal has decimals.
         If SetFullScale.ToString.IndexOf(".") = -1 Then
@@ -335,7 +333,7 @@ Partial Public Class frmMain
         ElseIf DisplayPoint = -1 Then
             CheckVal = CheckVal & ".0"
         End If
-        DisplayPoint = CheckVal.Length - (CheckVal.ToString.IndexOf(".") + 1)
+        DisplayPoint = CheckVal.Length - (CheckVal.IndexOf(".") + 1)
         ' Decimal keeps trailing zeros in its text, so a full scale of 100.00 counts 2 decimals.
         FullSPoint = SetFullScale.ToString.Length - (SetFullScale.ToString.IndexOf(".") + 1)
 

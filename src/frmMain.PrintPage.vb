@@ -35,15 +35,11 @@ Partial Public Class frmMain
               (System.Drawing.Color.FromArgb(LineColor.Mes))
         Dim pHPen As New System.Drawing.Pen _
               (System.Drawing.Color.FromArgb(LineColor.pH))
-        Dim ALPen As New System.Drawing.Pen _
-              (System.Drawing.Color.FromArgb(LineColor.AL))
 
         Dim MesBrush As New System.Drawing.SolidBrush _
               (System.Drawing.Color.FromArgb(LineColor.Mes))
         Dim pHBrush As New System.Drawing.SolidBrush _
               (System.Drawing.Color.FromArgb(LineColor.pH))
-        Dim ALBrush As New System.Drawing.SolidBrush _
-              (System.Drawing.Color.FromArgb(LineColor.AL))
         ' The top byte 0x80 makes the band about half transparent so grid lines show through it.
         Dim ContBrush As New System.Drawing.SolidBrush _
               (System.Drawing.Color.FromArgb(&H80ADD8E6))
@@ -472,10 +468,8 @@ Partial Public Class frmMain
         'オブジェクトを破棄
         MesPen.Dispose()
         pHPen.Dispose()
-        ALPen.Dispose()
         MesBrush.Dispose()
         pHBrush.Dispose()
-        ALBrush.Dispose()
         ContBrush.Dispose()
 
         GraphGraphics.Dispose()
@@ -492,10 +486,8 @@ Partial Public Class frmMain
     ''' </summary>
     Public Function FileNameExt(FileFullPath As String) As String
         'ファイルパスの最後の\か/から後を抽出
-        Dim ReturnFileNameStr As String
         FileFullPath = FileFullPath.Replace("""", "")
-        ReturnFileNameStr = FileFullPath.Substring(FileFullPath.LastIndexOfAny({"\"c, "/"c}) + 1)
-        Return ReturnFileNameStr
+        Return FileFullPath.Substring(FileFullPath.LastIndexOfAny({"\"c, "/"c}) + 1)
     End Function
 
     Function AddDecPoint(OrgVal As Integer, AddColum As Integer) As String

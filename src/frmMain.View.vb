@@ -498,8 +498,8 @@ Partial Public Class frmMain
             If ALFlg Then ALCheck = False
 
             'Set ScaleRange
-            StartDateTime = DateTime.Parse(LogData(StartCount).LogDate)
-            EndDateTime = DateTime.Parse(LogData(EndCount - 1).LogDate)
+            StartDateTime = LogData(StartCount).LogDate
+            EndDateTime = LogData(EndCount - 1).LogDate
             span = EndDateTime.Subtract(StartDateTime)
             ' One second is added so the span counts both end samples. 09:00:00 to 09:59:59 gives
             ' 3600 s and ScaleRange 1.

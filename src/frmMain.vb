@@ -147,8 +147,6 @@ Partial Public Class frmMain
 #End Region
 
     Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim mainDlg As New frmMain
-        mainDlg.Owner = Me
         Dim arg As String()
         Dim i As Integer
         AutoScaleMode = Windows.Forms.AutoScaleMode.Dpi
@@ -306,8 +304,6 @@ Partial Public Class frmMain
     Private Sub Bar_File_Open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bar_File_Open.Click
         Dim FileName As String
         Dim OPenDialog As New OpenFileDialog()
-        Dim i As Integer
-        Dim multi As Boolean
         ' This is cleared on every open and refilled only when more than one file is chosen, so
         ' Nothing here means a single file or a cancelled dialog.
         LogFileNamesC = Nothing
