@@ -86,7 +86,7 @@ Partial Class frmMain
         Me.BtnCopy = New System.Windows.Forms.Button()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.BtnAL = New System.Windows.Forms.CheckBox()
-        Me.BtnPrev = New System.Windows.Forms.Button()
+        Me.BtnRedo = New System.Windows.Forms.Button()
         Me.LblUndo = New System.Windows.Forms.Label()
         Me.BtnPreview = New System.Windows.Forms.Button()
         Me.BtnPH = New System.Windows.Forms.CheckBox()
@@ -845,17 +845,17 @@ Partial Class frmMain
         Me.BtnAL.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.BtnAL.UseVisualStyleBackColor = True
         '
-        'BtnPrev
+        'BtnRedo
         '
-        Me.BtnPrev.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-        Me.BtnPrev.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.BtnPrev.Location = New System.Drawing.Point(577, 117)
-        Me.BtnPrev.Name = "BtnPrev"
-        Me.BtnPrev.Size = New System.Drawing.Size(28, 25)
-        Me.BtnPrev.TabIndex = 43
-        Me.BtnPrev.TabStop = False
-        Me.BtnPrev.Text = "⇨"
-        Me.BtnPrev.UseVisualStyleBackColor = True
+        Me.BtnRedo.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.BtnRedo.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.BtnRedo.Location = New System.Drawing.Point(577, 117)
+        Me.BtnRedo.Name = "BtnRedo"
+        Me.BtnRedo.Size = New System.Drawing.Size(28, 25)
+        Me.BtnRedo.TabIndex = 43
+        Me.BtnRedo.TabStop = False
+        Me.BtnRedo.Text = "⇨"
+        Me.BtnRedo.UseVisualStyleBackColor = True
         '
         'LblUndo
         '
@@ -941,7 +941,7 @@ Partial Class frmMain
         Me.Controls.Add(Me.BG_ViewControl)
         Me.Controls.Add(Me.BtnPreview)
         Me.Controls.Add(Me.LblUndo)
-        Me.Controls.Add(Me.BtnPrev)
+        Me.Controls.Add(Me.BtnRedo)
         Me.Controls.Add(Me.BtnUndo)
         Me.Controls.Add(Me.BtnCopy)
         Me.Controls.Add(Me.GB_LogSetting)

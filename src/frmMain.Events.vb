@@ -201,7 +201,7 @@ Partial Public Class frmMain
         UndoIndex = 0
         UndoData(0).SUM = False
         BtnUndo.Enabled = False
-        BtnPrev.Enabled = False
+        BtnRedo.Enabled = False
 
         StartCount = Nothing
         EndCount = Nothing
@@ -513,7 +513,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub BtnPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPrev.Click
+    Private Sub BtnPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnRedo.Click
         If UndoIndex < 11 Then
             UndoChange(1)
         End If
@@ -540,7 +540,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' e is a step of -1 or +1. The caller must keep UndoIndex + e within UndoData. UndoCheck is
-    ''' set before ViewReflesh runs.
+    ''' set before ViewRefresh runs.
     ''' </summary>
     Sub UndoChange(ByVal e As Integer)
         UndoIndex += e
@@ -553,7 +553,7 @@ Partial Public Class frmMain
             If .Scale = True Then ChkScale.Checked = True Else ChkScale.Checked = False
         End With
         UndoCheck = True
-        ViewReflesh()
+        ViewRefresh()
     End Sub
 
     '------------------------------------------------------------------------------------
@@ -595,16 +595,16 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    'cmbSC選択変更時処理
+    'ScaleComboBox選択変更時処理
 
-    Private Sub CmbSC_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleComboBox.SelectionChangeCommitted
+    Private Sub ScaleComboBox_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleComboBox.SelectionChangeCommitted
         CmbSourceChange = True
         ' Windows raises SelectedValueChanged after this event and Mono before it, so the pick is
         ' applied here; a SelectedValueChanged that follows finds the flag cleared.
-        CmbSC_SelectedValueChanged(sender, e)
+        ScaleComboBox_SelectedValueChanged(sender, e)
     End Sub
 
-    Private Sub CmbSC_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleComboBox.SelectedValueChanged
+    Private Sub ScaleComboBox_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleComboBox.SelectedValueChanged
 
         Dim DataTime As Date
         Dim newCount As Long
@@ -643,7 +643,7 @@ Partial Public Class frmMain
                 newCount = StartCount
             Else
                 ' The chosen row's own time replaces the typed one.
-                newCount = SarchDatePoint(DataTime)
+                newCount = SearchDatePoint(DataTime)
                 DataTime = LogData(newCount).LogDate
             End If
 
@@ -711,7 +711,7 @@ Partial Public Class frmMain
                     If LogData(StartCount).LogDate = strTwk Then Exit Sub
 
                     '替幅のリストの処理に移す
-                    CmbSC_SelectedValueChanged(sender, e)
+                    ScaleComboBox_SelectedValueChanged(sender, e)
                 End If
             End If
         Catch ex As Exception
@@ -798,7 +798,7 @@ Partial Public Class frmMain
                 End If
 
                 '開始ポイントと内容に差異があれば同期を行う
-                If StartCount <> longPoint Then CmbSC_SelectedValueChanged(sender, e)
+                If StartCount <> longPoint Then ScaleComboBox_SelectedValueChanged(sender, e)
 
             End If
         End If
@@ -817,7 +817,7 @@ L0:
             If ChkScale.Checked = False Then
                 SetOffset = EdtData.eOFS
                 SetFullScale = EdtData.eC20
-                ViewReflesh()
+                ViewRefresh()
             End If
         End If
     End Sub

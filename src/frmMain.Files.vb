@@ -677,7 +677,7 @@ LogOut:
         Dim SaveLineCount As Integer
         Dim FileCount As Integer
         Dim ReadCount As Long
-        Dim DirectryNameS As String
+        Dim DirectoryName As String
         Dim FileCommonName As String
         Dim FileExt As String = ".DAT"
         Dim FileSaveName As String
@@ -691,7 +691,7 @@ LogOut:
 
 
 
-        DirectryNameS = LogFileName.Substring(0, LogFileName.LastIndexOfAny({"\"c, "/"c}))
+        DirectoryName = LogFileName.Substring(0, LogFileName.LastIndexOfAny({"\"c, "/"c}))
 
         FileCommonName = FileNameExt(LogFileName)
         ' The base name is cut at its first dot, so "run.a.DAT" gives "run".
@@ -732,13 +732,13 @@ LogOut:
                   "この操作により  " & FileCount & " 個の分割ファイルを作成します。" & vbCr & vbCr & _
                   "分割保存を実行しますか？", MsgBoxStyle.OkCancel, "分割保存") = MsgBoxResult.Ok Then
 
-            dlg.SelectedPath = DirectryNameS
+            dlg.SelectedPath = DirectoryName
             dlg.Description = "分割ファイルを保存するフォルダーを指定してください。" & vbCr & _
                               "元のファイル名+連番で保存されます。"
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                 ReadCount = 0
-                DirectryNameS = dlg.SelectedPath
+                DirectoryName = dlg.SelectedPath
 
 
                 Try
@@ -760,7 +760,7 @@ LogOut:
                         ' Numbers 1 to 9 get a leading zero, so names run "run_01.DAT",
                         ' "run_02.DAT" and on.
                         If (i.ToString.Length) = 1 Then FileTenk = "0" & i Else FileTenk = i
-                        FileSaveName = Path.Combine(DirectryNameS, FileCommonName & "_" & FileTenk & FileExt)
+                        FileSaveName = Path.Combine(DirectoryName, FileCommonName & "_" & FileTenk & FileExt)
 
                         Try
 

@@ -17,45 +17,45 @@ Partial Public Class frmMain
     ''' <summary>
     ''' 年月日から記録データポイント取得
     ''' </summary>
-    ''' <param name="SarchDate">取得したい年月日</param>
+    ''' <param name="SearchDate">取得したい年月日</param>
     ''' <returns>記録ポイント</returns>
     ''' <remarks></remarks>
-    Public Function SarchDatePoint(ByVal SarchDate As DateTime) As Long
+    Public Function SearchDatePoint(ByVal SearchDate As DateTime) As Long
 
         Dim cnt As Long     'カウント用
 
         'データが範囲外ならError
-        If LogData(0).LogDate > SarchDate Then
-            SarchDatePoint = -1
+        If LogData(0).LogDate > SearchDate Then
+            SearchDatePoint = -1
             Exit Function
         End If
         ' LogLineCount must be at least 1.
-        If LogData(LogLineCount - 1).LogDate < SarchDate Then
+        If LogData(LogLineCount - 1).LogDate < SearchDate Then
             ' A date after the last point returns the negated line count rather than -1.
-            SarchDatePoint = LogLineCount * -1
+            SearchDatePoint = LogLineCount * -1
             Exit Function
         End If
 
         '指定年月日と直近の記録データポイントを検索
-        Do Until LogData(cnt).LogDate >= SarchDate Or cnt = LogLineCount
+        Do Until LogData(cnt).LogDate >= SearchDate Or cnt = LogLineCount
 
             cnt += 1
-            If LogData(cnt).LogDate >= SarchDate Then
+            If LogData(cnt).LogDate >= SearchDate Then
                 Exit Do
             End If
         Loop
 
         '直近の記録データポイントから指定年月日との絶対値が小さい方を取得
-        If LogData(cnt).LogDate <> SarchDate Then
+        If LogData(cnt).LogDate <> SearchDate Then
             ' cnt is at least 1 here, because the loop only stays at 0 when index 0 equals
-            ' SarchDate. On a tie the earlier point wins; with points at 10:00 and 10:10, a search
+            ' SearchDate. On a tie the earlier point wins; with points at 10:00 and 10:10, a search
             ' for 10:05 returns the 10:00 index.
-            If SarchDate.Subtract(LogData(cnt - 1).LogDate) <= LogData(cnt).LogDate.Subtract(SarchDate) Then
+            If SearchDate.Subtract(LogData(cnt - 1).LogDate) <= LogData(cnt).LogDate.Subtract(SearchDate) Then
                 cnt -= 1
             End If
         End If
 
-        SarchDatePoint = cnt
+        SearchDatePoint = cnt
 
     End Function
 
@@ -536,14 +536,14 @@ Partial Public Class frmMain
         Dim FrontDate As String       'ファイルの先頭行日付
         Dim LastDate As String        'ファイルの末尾行日付
         Dim ReadLine As String        '読込んだ一行を一時保存
-        Dim LenByt As ULong           'ファイルのバイト数を一時保存
+        Dim LineTotal As ULong        'ファイルの行数を一時保存
         Dim DatLen As ULong           '一時保存用変数
         Dim cnt As Integer            '汎用ループカウンタ
 
         ReadFile = New System.IO.StreamReader(FileName)
         DatLen = FileLen(FileName) + 1
         ' The line count is counted from the file, so the last line read is the file's last.
-        LenByt = FileLineCount(FileName)
+        LineTotal = FileLineCount(FileName)
 
         'ファイル内容を一時保存して解放しメモリを確保
         Dim stream As New System.IO.MemoryStream(DatLen)
@@ -561,7 +561,7 @@ Partial Public Class frmMain
         'バイナリリーダの設定
         ReadFile = New System.IO.StreamReader(stream)
 
-        For cnt = 0 To LenByt - 1
+        For cnt = 0 To LineTotal - 1
 
             ReadLine = ReadFile.ReadLine
 
@@ -572,7 +572,7 @@ Partial Public Class frmMain
                 ' after the date in field 0.
                 FrontDate = FileSplit(0) & " " & String.Join(":", strTime)
 
-            ElseIf cnt = LenByt - 1 Then
+            ElseIf cnt = LineTotal - 1 Then
                 FileSplit = ReadLine.Split(","c)
                 strTime = FileSplit(1).Split(" "c)
                 LastDate = FileSplit(0) & " " & String.Join(":", strTime)
@@ -585,7 +585,7 @@ Partial Public Class frmMain
         ReadFile.Dispose()
 
         ' The third element is the counted line count.
-        LogFileDate = {FrontDate, LastDate, CStr(LenByt)}
+        LogFileDate = {FrontDate, LastDate, CStr(LineTotal)}
 
     End Function
 

@@ -77,9 +77,9 @@ Partial Public Class frmMain
                 Exit Sub
 
             Case "15分"
-                ' SarchDatePoint's result plus one is the end index. A negative result is taken by
+                ' SearchDatePoint's result plus one is the end index. A negative result is taken by
                 ' its magnitude and forces the window to be anchored on that end.
-                selectECount = SarchDatePoint(SDateTime.AddMinutes(15)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddMinutes(15)) + 1
                 If selectECount < 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
@@ -88,85 +88,85 @@ Partial Public Class frmMain
                 ' was flagged, the start is found by stepping the same span back from the end
                 ' time, so the window keeps its full length.
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddMinutes(-15))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddMinutes(-15))
                 Else
                     selectSCount = lngSCount
                 End If
                 CmbSelectCheck = 1
 
             Case "30分"
-                selectECount = SarchDatePoint(SDateTime.AddMinutes(30)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddMinutes(30)) + 1
                 If selectECount <= 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
                 End If
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddMinutes(-30))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddMinutes(-30))
                 Else
                     selectSCount = lngSCount
                 End If
                 CmbSelectCheck = 2
 
             Case "1時間"
-                selectECount = SarchDatePoint(SDateTime.AddHours(1)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddHours(1)) + 1
                 If selectECount < 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
                 End If
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddHours(-1))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddHours(-1))
                 Else
                     selectSCount = lngSCount
                 End If
                 CmbSelectCheck = 3
 
             Case "6時間"
-                selectECount = SarchDatePoint(SDateTime.AddHours(6)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddHours(6)) + 1
                 If selectECount < 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
                 End If
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddHours(-6))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddHours(-6))
                 Else
                     selectSCount = lngSCount
                 End If
                 CmbSelectCheck = 4
 
             Case "1日"
-                selectECount = SarchDatePoint(SDateTime.AddDays(1)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddDays(1)) + 1
                 If selectECount < 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
                 End If
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddDays(-1))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddDays(-1))
                 Else
                     selectSCount = lngSCount
                 End If
                 CmbSelectCheck = 5
 
             Case "10日"
-                selectECount = SarchDatePoint(SDateTime.AddDays(10)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddDays(10)) + 1
                 If selectECount < 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
                 End If
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddDays(-10))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddDays(-10))
                 Else
                     selectSCount = lngSCount
                 End If
                 CmbSelectCheck = 6
 
             Case "30日"
-                selectECount = SarchDatePoint(SDateTime.AddDays(30)) + 1
+                selectECount = SearchDatePoint(SDateTime.AddDays(30)) + 1
                 If selectECount < 0 Then
                     ErrCheck = 1
                     selectECount = selectECount * -1
                 End If
                 If selectECount < lngSCount + MinimumGPoints Or ErrCheck = 1 Then
-                    selectSCount = SarchDatePoint(LogData(selectECount).LogDate.AddDays(-30))
+                    selectSCount = SearchDatePoint(LogData(selectECount).LogDate.AddDays(-30))
                 Else
                     selectSCount = lngSCount
                 End If
@@ -182,14 +182,14 @@ Partial Public Class frmMain
         EndCount = selectECount
         InsetCount = EndCount - StartCount
         ViewPosX = 0
-        ViewReflesh()
+        ViewRefresh()
     End Sub
 
-    Private Sub TboxVT_Click(sender As Object, e As EventArgs) Handles FullScaleBox.Click
+    Private Sub FullScaleBox_Click(sender As Object, e As EventArgs) Handles FullScaleBox.Click
         If FullScaleBox.Text <> "" Then FullScaleBox.SelectAll()
     End Sub
 
-    Private Sub TboxVT_KeyPress(sender As Object, e As KeyPressEventArgs) Handles FullScaleBox.KeyPress
+    Private Sub FullScaleBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles FullScaleBox.KeyPress
         Try
             If e.KeyChar = vbCr Then
                 ' With no file loaded the entry is cleared rather than applied.
@@ -207,7 +207,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub TboxVT_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FullScaleBox.Leave
+    Private Sub FullScaleBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FullScaleBox.Leave
         Try
             If Not FileLoadCheck Then
                 ' 編集データが無いので中断
@@ -221,11 +221,11 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub TboxVB_Click(sender As Object, e As EventArgs) Handles OffsetBox.Click
+    Private Sub OffsetBox_Click(sender As Object, e As EventArgs) Handles OffsetBox.Click
         If OffsetBox.Text <> "" Then OffsetBox.SelectAll()
     End Sub
 
-    Private Sub TboxVB_KeyPress(sender As Object, e As KeyPressEventArgs) Handles OffsetBox.KeyPress
+    Private Sub OffsetBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles OffsetBox.KeyPress
         Try
             If e.KeyChar = vbCr Then
                 If Not FileLoadCheck Then
@@ -241,7 +241,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub TboxVB_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OffsetBox.Leave
+    Private Sub OffsetBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OffsetBox.Leave
         Try
             If Not FileLoadCheck Then
                 ' 編集データが無いので中断
@@ -328,13 +328,13 @@ Partial Public Class frmMain
 
         ClearUndo()
 
-        ViewReflesh()
+        ViewRefresh()
     End Sub
 
     ''' <summary>
     ''' Refreshes labels and boxes from EdtData and the current window, then redraws.
     ''' </summary>
-    Public Sub ViewReflesh()
+    Public Sub ViewRefresh()
         With EdtData
             LblFS.Text = .eC20
             LblCont.Text = .eCont
@@ -566,9 +566,9 @@ Partial Public Class frmMain
             If UndoIndex > 0 Then BtnUndo.Enabled = True Else BtnUndo.Enabled = False
             If UndoIndex < 11 Then
                 ' Redo is offered only if the slot after the current one has been filled.
-                If UndoData(UndoIndex + 1).SUM Then BtnPrev.Enabled = True Else BtnPrev.Enabled = False
+                If UndoData(UndoIndex + 1).SUM Then BtnRedo.Enabled = True Else BtnRedo.Enabled = False
             Else
-                BtnPrev.Enabled = False
+                BtnRedo.Enabled = False
             End If
             ControlEnableCheck()
         End If

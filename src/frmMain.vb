@@ -125,7 +125,7 @@ Partial Public Class frmMain
     Friend WithEvents Label表示幅 As System.Windows.Forms.Label
     Friend WithEvents Label開始時 As System.Windows.Forms.Label
     Public WithEvents BtnUndo As System.Windows.Forms.Button
-    Public WithEvents BtnPrev As System.Windows.Forms.Button
+    Public WithEvents BtnRedo As System.Windows.Forms.Button
     Friend WithEvents LblUndo As System.Windows.Forms.Label
     Friend WithEvents Bar_File_Preview As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents BtnPreview As System.Windows.Forms.Button
@@ -203,7 +203,7 @@ Partial Public Class frmMain
         BtnPH.Enabled = False
 
         BtnUndo.Enabled = False
-        BtnPrev.Enabled = False
+        BtnRedo.Enabled = False
 
         FileLoadCheck = False
         MultiDAT = False

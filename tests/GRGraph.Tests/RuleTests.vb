@@ -54,9 +54,9 @@ Public Class RuleTests
         Gui.Run(
             Sub(form)
                 form.FileOpen(log)
-                Assert.Equal(-1L, form.SarchDatePoint(#2026-08-01 08:59#))
-                Assert.Equal(-120L, form.SarchDatePoint(#2026-08-02 05:00#))
-                Assert.Equal({3L, 3L, 4L}, {form.SarchDatePoint(#2026-08-01 09:30#), form.SarchDatePoint(#2026-08-01 09:35#), form.SarchDatePoint(#2026-08-01 09:36#)})
+                Assert.Equal(-1L, form.SearchDatePoint(#2026-08-01 08:59#))
+                Assert.Equal(-120L, form.SearchDatePoint(#2026-08-02 05:00#))
+                Assert.Equal({3L, 3L, 4L}, {form.SearchDatePoint(#2026-08-01 09:30#), form.SearchDatePoint(#2026-08-01 09:35#), form.SearchDatePoint(#2026-08-01 09:36#)})
             End Sub)
     End Sub
 

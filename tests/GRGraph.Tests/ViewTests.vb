@@ -76,8 +76,8 @@ Public Class ViewTests
                 Assert.True(form.BtnUndo.Enabled)
                 form.BtnUndo.PerformClick()
                 Assert.Equal({0L, 120L}, Window(form))
-                Assert.True(form.BtnPrev.Enabled)
-                form.BtnPrev.PerformClick()
+                Assert.True(form.BtnRedo.Enabled)
+                form.BtnRedo.PerformClick()
                 Assert.Equal(zoomed, Window(form))
                 form.Bar_SCR_Reset.PerformClick()
                 Assert.Equal({0L, 120L}, Window(form))
@@ -97,7 +97,7 @@ Public Class ViewTests
                 Next
                 Assert.Equal(11, CInt(Field(form, "UndoIndex")))
                 ' Redo at the newest view stays there.
-                Raise(form.BtnPrev, "Click", EventArgs.Empty)
+                Raise(form.BtnRedo, "Click", EventArgs.Empty)
                 Assert.Equal(11, CInt(Field(form, "UndoIndex")))
                 For i = 1 To 10
                     form.BtnUndo.PerformClick()
