@@ -75,7 +75,7 @@ Partial Public Class frmMain
             If ext = ".DAT" Then
                 MultiFile = Nothing
                 MultiDAT = False
-                ' LogFileNamesC is set only by a drop of more than one file. Finally clears it, so
+                ' LogFileNamesC is set only when more than one file is given. Finally clears it, so
                 ' the next single open takes this branch.
                 If LogFileNamesC Is Nothing Then
                     ' An empty file is rejected before LogFileName changes, so the current graph

@@ -72,7 +72,7 @@ Private Const xlMaxsize As Int32 = 65000&
             SetFullScale = 0.0
             FileMax = 0
 
-            'ファイルサイズから読込総行数を確定
+            '読込総行数を確定
             If MultiDAT = False Then
                 ' The single-file line count is counted from the file, so every line read fits
                 ' in the slots whatever the length of its records.
@@ -218,8 +218,8 @@ Private Const xlMaxsize As Int32 = 65000&
 
                 Loop While RLtext IsNot Nothing
 
-                ' For a single file, the estimate is replaced by the number of lines actually
-                ' read. Joined files keep the precomputed total.
+                ' For a single file, the total is the number of lines read. Joined files keep
+                ' the precomputed total.
                 If MultiDAT = False Then
                     '総行数を変数に格納
                     LogLineCount = CLng(RLe)

@@ -1,15 +1,6 @@
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "PublicStruct"
-#End Region
-
-#Region "PrivateStruct"
-#End Region
-
-#Region "Constant"
-#End Region
-
 #Region "Subroutine"
     ''' <summary>
     ''' Scrolls the view by lngP rows, to the right when positive and to the left otherwise, keeping
